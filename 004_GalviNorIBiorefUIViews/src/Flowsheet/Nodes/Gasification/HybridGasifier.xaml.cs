@@ -1,0 +1,18 @@
+using System.Windows;
+using System.Windows.Controls;
+
+namespace GalviNor.IBioref.UI.Views.Flowsheet.Nodes.Gasification;
+
+/// <summary>
+/// Interaction logic for HybridGasifier.xaml
+/// </summary>
+public partial class HybridGasifier : UserControl
+{
+    /// <summary>
+    /// InitializeComponent must run first; named XAML elements stay null until then.
+    /// </summary>
+    public HybridGasifier()
+    {
+        InitializeComponent();
+    }
+}

@@ -1,0 +1,16 @@
+using System.Windows.Controls;
+
+namespace GalviNor.IBioref.UI.Views.Flowsheet.Nodes.Lignin
+{
+    public partial class LignoForce : UserControl
+    {
+        /// <summary>
+        /// Loads the controls and bindings declared in the paired XAML markup.
+        /// </summary>
+        public LignoForce()
+        {
+            InitializeComponent();
+        }
+    }
+
+}

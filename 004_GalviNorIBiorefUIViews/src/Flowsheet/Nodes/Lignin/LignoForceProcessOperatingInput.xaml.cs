@@ -1,0 +1,15 @@
+using System.Windows.Controls;
+
+namespace GalviNor.IBioref.UI.Views.Flowsheet.Nodes.Lignin
+{
+    public partial class LignoForceProcessOperatingInput : UserControl
+    {
+        /// <summary>
+        /// Loads the controls and bindings declared in the paired XAML markup.
+        /// </summary>
+        public LignoForceProcessOperatingInput()
+        {
+            InitializeComponent();
+        }
+    }
+}

@@ -1,0 +1,15 @@
+using System.Windows.Controls;
+
+namespace GalviNor.IBioref.UI.Views.ParametersAndResults.EconomicImpacts.InvestmentCost.ComponentDescriptions;
+
+/// <summary>
+/// Interaction logic for Expense.xaml
+/// </summary>
+public partial class Expense : UserControl
+{
+    public Expense()
+    {
+        // Same class name as ComponentValues.Expense, so markup must map this namespace.
+        InitializeComponent();
+    }
+}

@@ -1,0 +1,10 @@
+namespace GalviNor.Common.Charting
+{
+    /// <summary>
+    /// Creates an ISeries and takes no arguments.
+    /// </summary>
+    public interface ISeriesFactory
+    {
+        ISeries CreateSeries();
+    }
+}

@@ -1,0 +1,33 @@
+using NLog;
+using NLog.Targets;
+
+namespace GalviNor.Common.Logger.LoggerFileCleaner;
+
+/// <summary>
+/// Base for folder cleaners; subclasses decide when to stop and call DeleteFile to remove one file
+/// per pass.
+/// </summary>
+public abstract class BaseLoggerCleaner : IBaseLoggerCleaner
+{
+    protected abstract void Clean(string path, FileTarget fileTarget);
+
+    protected void DeleteFile(FileTarget fileTarget)
+    {
+        if (null == fileTarget)
+        {
+            throw new ArgumentNullException(nameof(fileTarget));
+        }
+        try
+        {
+            // The file name layout may contain date parts, so it is rendered against the current
+            // time to get today's path.
+            LogEventInfo logEvent = new() { TimeStamp = DateTime.Now };
+            string path = fileTarget.FileName.Render(logEvent);
+            // The rendered path is used as a folder, and its first listed file is the one removed.
+            DirectoryInfo folder = new(path);
+            FileInfo[] files = folder.GetFiles();
+            File.Delete(path+"/"+files[0].Name);
+        }
+        catch { }
+    }
+} 
