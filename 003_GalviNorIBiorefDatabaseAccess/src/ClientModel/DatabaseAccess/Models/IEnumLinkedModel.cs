@@ -1,0 +1,7 @@
+namespace GalviNor.IBioref.ClientModel.DatabaseAccess.Models
+{
+    public interface IEnumLinkedModel : IModel
+    {
+        int EnumKey { get; }
+    }
+}

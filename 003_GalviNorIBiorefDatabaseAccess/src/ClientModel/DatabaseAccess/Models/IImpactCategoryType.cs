@@ -1,0 +1,6 @@
+namespace GalviNor.IBioref.ClientModel.DatabaseAccess.Models
+{
+    public interface IImpactCategoryType : IEnumLinkedModel
+    {
+    }
+}

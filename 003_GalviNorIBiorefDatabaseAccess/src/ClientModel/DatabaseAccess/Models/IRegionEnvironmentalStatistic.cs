@@ -1,0 +1,8 @@
+namespace GalviNor.IBioref.ClientModel.DatabaseAccess.Models
+{
+    public interface IRegionEnvironmentalStatistic : IModel
+    {
+        IRegion Region { get; }
+        IDrainageRegion DrainageRegion { get; }
+    }
+}

@@ -1,0 +1,8 @@
+using GalviNor.IBioref.ClientModel.DatabaseAccess.Models;
+
+namespace GalviNor.IBioref.ClientModel.DatabaseAccess.Repositories
+{
+    public interface ICountryRepository : IModelRepository<ICountry>
+    {
+    }
+}
