@@ -580,7 +580,7 @@ namespace GalviNor.Common.Util
         /// <param name="value2">The second value to compare</param>
         /// <param name="numberOfImportantDecimals">Compares the numbers after rounding them using the given decimal value</param>
         /// <returns>if the truncated value1 and value2 after rounding are near each other</returns>
-        public static bool AlmostEquals(this double value1, double value2, uint numberOfImportantDecimals)
+        public static bool AlmostEquals(this double value1, double value2, uint numberOfImportantDecimals = 10)
         {
             // The difference is rounded two places finer than the tolerance; with 2 decimals,
             // 1.234 and 1.239 differ by 0.005, below 0.01, so they are equal.

@@ -10,6 +10,8 @@ namespace GalviNor.Common.Enum
     {
         Temperature,
         General,
-        Monetary
+        Monetary,
+        None,
+        All
     }
 }
