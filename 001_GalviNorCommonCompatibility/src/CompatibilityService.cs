@@ -78,7 +78,7 @@ namespace GalviNor.Common.Compatibility
             // needs throws IndexOutOfRangeException.
             var information = string.Join("", line).Split(',');
             var changeVersionString = information[0];
-            if (changeVersionString == null)
+            if (string.IsNullOrEmpty(changeVersionString))
                 return;
             var changeVersion = new Version(changeVersionString);
             if (!IsApplicableChange(fileVersion, applicationVersion, changeVersion))
