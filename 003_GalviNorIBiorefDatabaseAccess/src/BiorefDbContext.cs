@@ -1,3 +1,4 @@
+using GalviNor.IBioref.DataAccess.Properties;
 using GalviNor.IBioref.DatabaseAccess.Maps;
 using GalviNor.IBioref.DatabaseAccess.Models;
 using System;
@@ -9,8 +10,9 @@ using System.Reflection;
 namespace GalviNor.IBioref.DatabaseAccess
 {
 	/// <summary>
-	/// Entity Framework context over the SQLite file that sits beside the executing assembly; each
-	/// instance opens its own connection to that file.
+	/// Entity Framework context over the SQLite file that the DatabaseFullPath setting names, or,
+	/// while it names none, the one that sits beside the executing assembly; each instance opens
+	/// its own connection to that file.
 	/// </summary>
 	public class BiorefDbContext : DbContext
 	{
@@ -27,7 +29,7 @@ namespace GalviNor.IBioref.DatabaseAccess
 		/// </summary>
 		public BiorefDbContext() : base(new SQLiteConnection()
 		{
-			ConnectionString = new SQLiteConnectionStringBuilder() { DataSource = GetCurrentPath() + "\\IBioref.db", ForeignKeys = true }.ConnectionString
+			ConnectionString = new SQLiteConnectionStringBuilder() { DataSource = string.IsNullOrEmpty(Settings.Default.DatabaseFullPath) ? GetCurrentPath() + "\\IBioref.db" : Settings.Default.DatabaseFullPath, ForeignKeys = true }.ConnectionString
 		}, contextOwnsConnection: true)
 		{
 			// A null initializer stops Entity Framework from creating or migrating the schema, so
@@ -45,6 +47,8 @@ namespace GalviNor.IBioref.DatabaseAccess
 			modelBuilder.Configurations.Add(new CountrySubdivisionMap());
 			modelBuilder.Configurations.Add(new CountrySubdivisionBorderCoordinatesMap());
 			modelBuilder.Configurations.Add(new RegionMap());
+			// The neighbour side of a surrounding-region link has no collection on Region.
+			modelBuilder.Entity<SurroundingRegion>().HasRequired(sr => sr.Region).WithMany().HasForeignKey(sr => sr.SurroundingRegionId);
 			modelBuilder.Configurations.Add(new RegionSubdivisionMap());
 			modelBuilder.Configurations.Add(new MultiplierMap());
 			modelBuilder.Configurations.Add(new RegionEnvironmentalStatisticMap());

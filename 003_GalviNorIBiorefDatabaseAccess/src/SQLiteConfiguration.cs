@@ -1,5 +1,8 @@
+using System.Data.Common;
 using System.Data.Entity;
 using System.Data.Entity.Core.Common;
+using System.Data.Entity.Core.EntityClient;
+using System.Data.Entity.Infrastructure;
 using System.Data.SQLite;
 using System.Data.SQLite.EF6;
 
@@ -17,6 +20,23 @@ namespace GalviNor.IBioref.DatabaseAccess
 			SetProviderFactory("System.Data.SQLite", SQLiteFactory.Instance);
 			SetProviderFactory("System.Data.SQLite.EF6", SQLiteProviderFactory.Instance);
 			SetProviderServices("System.Data.SQLite", (DbProviderServices)SQLiteProviderFactory.Instance.GetService(typeof(DbProviderServices)));
+			SetProviderFactoryResolver(new ProviderFactoryResolver());
+		}
+
+		/// <summary>
+		/// The netstandard build of System.Data.SQLite does not hand out its factory from the
+		/// connection, so Entity Framework is told which factory serves a SQLiteConnection.
+		/// </summary>
+		private class ProviderFactoryResolver : IDbProviderFactoryResolver
+		{
+			public DbProviderFactory ResolveProviderFactory(DbConnection connection)
+			{
+				if (connection is SQLiteConnection)
+					return SQLiteFactory.Instance;
+				if (connection is EntityConnection)
+					return EntityProviderFactory.Instance;
+				return DbProviderFactories.GetFactory(connection);
+			}
 		}
 	}
 }

@@ -18,9 +18,6 @@ namespace GalviNor.IBioref.DatabaseAccess.Maps
       HasMany(r => r.SurroundingRegions).
         WithRequired(sr => sr.BaseRegion).
         HasForeignKey(sr => sr.BaseRegionId);
-      HasMany(r => r.SurroundingRegions).
-        WithRequired(sr => sr.Region).
-        HasForeignKey(sr => sr.SurroundingRegionId);
     }
   }
 }
