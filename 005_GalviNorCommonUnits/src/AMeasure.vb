@@ -124,6 +124,16 @@ Public MustInherit Class AMeasure
         End Get
     End Property
 
+    ''' <summary>
+    ''' m(unit) reads the measure in unit through the Value(unit) of the measure's own class, so
+    ''' the density-, enthalpie- and mole-aware families are read with their own rules.
+    ''' </summary>
+    Default Public ReadOnly Property Item(ByVal unit As AUnit) As Decimal
+        Get
+            Return CObj(Me).Value(unit)
+        End Get
+    End Property
+
     Public Property CurrentUnitDenotation() As String
         Get
             Return mobjCurrentUnit.Denotation
@@ -359,6 +369,12 @@ Public MustInherit Class AMeasure
         ''' Cubic feet in one cubic metre. For example, 2 m³ = 70.62932494 ft³.
         ''' </summary>
         Protected Const CUBICMETRE_TO_CUBICFEET As Decimal = 35.31466247D
+        ''' <summary>
+        ''' "No value" markers returned by the Convert functions: the same as UnitUtil.NaN, and its
+        ''' Double form.
+        ''' </summary>
+        Public Const mdecNull As Decimal = Decimal.MaxValue
+        Public Const mdblNull As Double = CDbl(Decimal.MaxValue)
 #End Region
 
         Protected Sub New(ByVal Symbol As String, ByVal Denotation As String)

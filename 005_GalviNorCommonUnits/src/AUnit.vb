@@ -26,7 +26,7 @@ Public MustInherit Class AUnit
     Public MustOverride ReadOnly Property Grouping(ByVal Index As Integer) As IEnumerable(Of IUnit)
 
 
-    Public ReadOnly Property Denotation() As String
+    Public ReadOnly Property Denotation() As String Implements IUnit.Denotation
         Get
             Return mstrDenotation
         End Get

@@ -210,7 +210,7 @@ Public MustInherit Class AbstractVolumeFlow : Inherits AMeasure
     ''' that a Decimal.MaxValue density or stored value comes through as Decimal.MaxValue.
     ''' </summary>
     Public Function ToMassFlow() As MassFlow
-        Return New MassFlow(Me.Value(AbstractVolumeFlow.Unit.KiloPerSecond), MassFlow.Unit.KiloPerSecond)
+        Return New MassFlow(Me.Value(CType(AbstractVolumeFlow.Unit.KiloPerSecond, Unit)), MassFlow.Unit.KiloPerSecond)
     End Function
 #Region "Inner Classes"
 

@@ -186,7 +186,7 @@ Public Class EnergyCost
 
 #End Region
 
-        Public ReadOnly Property Denotation() As String
+        Public ReadOnly Property Denotation() As String Implements IUnit.Denotation
             Get
                 Return Me.mstrDenotation
             End Get
@@ -1190,6 +1190,12 @@ Public Class EnergyCost
             Else
                 Return Math.Round(Me.Value(Unit), Decimales)
             End If
+        End Get
+    End Property
+
+    Default Public ReadOnly Property Item(ByVal Unit As EnergyUnit) As Decimal
+        Get
+            Return Me.Value(Unit)
         End Get
     End Property
 

@@ -63,6 +63,9 @@ Public Class SteamProduction
         ''' </summary>
         Protected Class mMetricTonPerhours
             Inherits SteamProduction.Unit
+            Public Sub New()
+                MyBase.New("t/h", "MetricTonPerHour")
+            End Sub
             Public Overrides ReadOnly Property MeasurementSystem As enumMeasurementSystem
                 Get
                     Return Global.GalviNor.Common.Units.enumMeasurementSystem.Metric
@@ -83,6 +86,9 @@ Public Class SteamProduction
         End Class
         Protected Class mMetricTonPerDays
             Inherits SteamProduction.Unit
+            Public Sub New()
+                MyBase.New("t/d", "MetricTonPerDay")
+            End Sub
             Public Overrides ReadOnly Property MeasurementSystem As enumMeasurementSystem
                 Get
                     Return Global.GalviNor.Common.Units.enumMeasurementSystem.Metric
@@ -108,6 +114,10 @@ Public Class SteamProduction
         ''' </summary>
         Protected Class mBoilerHorsePower
             Inherits SteamProduction.Unit
+            Public Sub New()
+                MyBase.New("BHP", "BoilerHorsePower")
+                mboolEnthalpie = True
+            End Sub
             Public Overrides ReadOnly Property MeasurementSystem As enumMeasurementSystem
                 Get
                     Return Global.GalviNor.Common.Units.enumMeasurementSystem.Imperial
@@ -131,6 +141,9 @@ Public Class SteamProduction
         ''' </summary>
         Protected Class mPoundsPerHours
             Inherits SteamProduction.Unit
+            Public Sub New()
+                MyBase.New("lb/h", "PoundsPerHour")
+            End Sub
             Public Overrides ReadOnly Property MeasurementSystem As enumMeasurementSystem
                 Get
                     Return Global.GalviNor.Common.Units.enumMeasurementSystem.Imperial
@@ -151,6 +164,9 @@ Public Class SteamProduction
         End Class
         Protected Class mKiloPoundsPerHours
             Inherits SteamProduction.Unit
+            Public Sub New()
+                MyBase.New("klb/h", "KiloPoundsPerHour")
+            End Sub
             Public Overrides ReadOnly Property MeasurementSystem As enumMeasurementSystem
                 Get
                     Return Global.GalviNor.Common.Units.enumMeasurementSystem.Imperial
@@ -171,6 +187,10 @@ Public Class SteamProduction
         End Class
         Protected Class mGigaJoulePerHour
             Inherits SteamProduction.Unit
+            Public Sub New()
+                MyBase.New("GJ/h", "GigaJoulePerHour")
+                mboolEnthalpie = True
+            End Sub
             Public Overrides Function FromBaseUnit(ByVal Value As Decimal) As Decimal
                 Return Value * SteamProduction.Unit.METRICTONS_TO_GJ(DEFAULT_ENTHALPIE)
             End Function
@@ -199,6 +219,10 @@ Public Class SteamProduction
         End Class
         Protected Class mMegaWatt
             Inherits SteamProduction.Unit
+            Public Sub New()
+                MyBase.New("MW", "MegaWatt")
+                mboolEnthalpie = True
+            End Sub
             Public Overrides Function FromBaseUnit(ByVal Value As Decimal) As Decimal
                 Return Value * SteamProduction.Unit.METRICTONS_TO_MEGAWATT(DEFAULT_ENTHALPIE)
             End Function
@@ -224,6 +248,10 @@ Public Class SteamProduction
         End Class
         Protected Class mKiloWatt
             Inherits SteamProduction.Unit
+            Public Sub New()
+                MyBase.New("kW", "KiloWatt")
+                mboolEnthalpie = True
+            End Sub
             Public Overrides ReadOnly Property MeasurementSystem As enumMeasurementSystem
                 Get
                     Return Global.GalviNor.Common.Units.enumMeasurementSystem.Metric
@@ -244,6 +272,10 @@ Public Class SteamProduction
         End Class
         Protected Class mMMBtuPerHours
             Inherits SteamProduction.Unit
+            Public Sub New()
+                MyBase.New("MMBtu/h", "MMBtuPerHour")
+                mboolEnthalpie = True
+            End Sub
             Public Overrides ReadOnly Property MeasurementSystem As enumMeasurementSystem
                 Get
                     Return Global.GalviNor.Common.Units.enumMeasurementSystem.Imperial
@@ -264,6 +296,9 @@ Public Class SteamProduction
         End Class
         Protected Class mKiloPerSeconds
             Inherits Unit
+            Public Sub New()
+                MyBase.New("kg/s", "KiloPerSecond")
+            End Sub
             Public Overrides ReadOnly Property MeasurementSystem As enumMeasurementSystem
                 Get
                     Return Global.GalviNor.Common.Units.enumMeasurementSystem.Metric
@@ -291,6 +326,9 @@ Public Class SteamProduction
 
         Protected Class mKiloPerHour
             Inherits Unit
+            Public Sub New()
+                MyBase.New("kg/h", "KiloPerHour")
+            End Sub
             Public Overrides ReadOnly Property MeasurementSystem As enumMeasurementSystem
                 Get
                     Return Global.GalviNor.Common.Units.enumMeasurementSystem.Metric

@@ -12,6 +12,14 @@ Public Module UnitUtil
     ''' Litres in one oil barrel.
     ''' </summary>
     Friend Const LITRE_PER_BARREL As Decimal = 158.987D
+    ''' <summary>
+    ''' The same "no value" marker under the names the measure classes use. The Double forms are
+    ''' what the Double Convert functions return for a missing unit.
+    ''' </summary>
+    Friend Const INVALID_NUMBER As Decimal = NaN
+    Friend Const DOUBLE_INVALID_NUMBER As Double = CDbl(NaN)
+    Friend Const InvalidValue As Decimal = NaN
+    Friend Const InvalidValueDouble As Double = Double.NaN
 
 #End Region
 
@@ -74,6 +82,7 @@ Public Module UnitUtil
         End If
     End Function
 
+    <Runtime.CompilerServices.Extension()>
     Friend Function IsValidDenominator(ByVal Value As Decimal) As Boolean
         If Value = Decimal.Zero Then 'Jamais 0
             Return False
@@ -83,6 +92,7 @@ Public Module UnitUtil
         Return True
     End Function
 
+    <Runtime.CompilerServices.Extension()>
     Friend Function IsValidNumber(ByVal Value As Decimal) As Boolean
         If Value = UnitUtil.NaN Then Return False
         If Value = UnitUtil.THRESHOLD Then Return False
@@ -267,6 +277,15 @@ Public Module UnitUtil
         If Value.Value = UnitUtil.NaN Then Return False
         If Value.Value = UnitUtil.THRESHOLD Then Return False
         Return True
+    End Function
+
+    ''' <summary>
+    ''' Extension form for HeatLoad (load.IsValidNumber). It is not typed on AMeasure, where it would
+    ''' capture the unqualified IsValidNumber(x) calls made inside the measure classes.
+    ''' </summary>
+    <Runtime.CompilerServices.Extension()>
+    Public Function IsValidNumber(ByVal Value As HeatLoad) As Boolean
+        Return IsValidNumber(CType(Value, AMeasure))
     End Function
 
     Public Function SymbolToUnit(ByVal Symbol As String, ByVal Unit As AUnit) As AUnit

@@ -153,22 +153,22 @@ Public Class Pressure
         ''' </summary>
         Public Const DEFAULT_UNITS_LIST_INDEX As Integer = 4
 
-        Public Shared Pascals As New mPascals
-        Public Shared KiloPascal As New mKiloPascals
-        Public Shared psi As New mpsi
-        Public Shared Atmospheres As New mAtmospheres
-        Public Shared bar As New mbar
+        Public Shared Pascals As Unit = New mPascals
+        Public Shared KiloPascal As Unit = New mKiloPascals
+        Public Shared psi As Unit = New mpsi
+        Public Shared Atmospheres As Unit = New mAtmospheres
+        Public Shared bar As Unit = New mbar
 
-        Public Shared PascalG As New mPascalsG
-        Public Shared KiloPascalG As New mKiloPascalsG
-        Public Shared MegaPascal As New mMegaPascals
-        Public Shared MegaPascalG As New mMegaPascalsG
-        Public Shared psiG As New mpsiG
-        Public Shared barG As New mBarG
+        Public Shared PascalG As Unit = New mPascalsG
+        Public Shared KiloPascalG As Unit = New mKiloPascalsG
+        Public Shared MegaPascal As Unit = New mMegaPascals
+        Public Shared MegaPascalG As Unit = New mMegaPascalsG
+        Public Shared psiG As Unit = New mpsiG
+        Public Shared barG As Unit = New mBarG
 
-        Public Shared inHg As New mInHg
-        Public Shared mmHg As New mMmHg
-        Public Shared inHgG As New mInHgG
+        Public Shared inHg As Unit = New mInHg
+        Public Shared mmHg As Unit = New mMmHg
+        Public Shared inHgG As Unit = New mInHgG
 
         ''' <summary>
         ''' Shared field initializers run in declaration order, so BaseUnit must stay below
@@ -694,8 +694,8 @@ Public Class MolecularWeight
     Public MustInherit Class Unit
         Inherits AMeasure.Unit
 
-        Public Shared GramPerMol As New mGramPerMol
-        Public Shared PoundPerPoundMol As New mPoundPerPoundMol
+        Public Shared GramPerMol As Unit = New mGramPerMol
+        Public Shared PoundPerPoundMol As Unit = New mPoundPerPoundMol
         ''' <summary>
         ''' Must stay below GramPerMol for the same initializer-order reason as in Pressure;
         ''' placed above it, it would be Nothing.
@@ -881,8 +881,8 @@ Public Class Percentage
     Public MustInherit Class Unit
         Inherits AMeasure.Unit
 
-        Public Shared Percentage As New mPercentage
-        Public Shared Ratio As New mRatio
+        Public Shared Percentage As Unit = New mPercentage
+        Public Shared Ratio As Unit = New mRatio
         ''' <summary>
         ''' Must stay below the Percentage field so initialization does not leave it Nothing.
         ''' </summary>

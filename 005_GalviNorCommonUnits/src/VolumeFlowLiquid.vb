@@ -469,7 +469,7 @@ Public Class VolumeFlowLiquid
 				If Not IsValidNumber(Value) Then Return Decimal.MinValue
 				' The year is derived from the day through Unit.DAY_TO_YEAR, so changing that
 				' constant changes this unit.
-				Return Value * 60 * 60 * 24 * Unit.DAY_TO_YEAR
+				Return Value * 60 * 60 * 24 * DAY_TO_YEAR
 			End Function
 
 			Public Overrides Function FromBaseUnitDensity(Value As Decimal, Density As Density) As Decimal
@@ -482,7 +482,7 @@ Public Class VolumeFlowLiquid
 				If Not IsValidNumber(Value) Then Return Decimal.MinValue
 				' This must stay the exact inverse of FromBaseUnit, dividing by the same
 				' factors.
-				Return Value / 60 / 60 / 24 / Unit.DAY_TO_YEAR
+				Return Value / 60 / 60 / 24 / DAY_TO_YEAR
 			End Function
 
 			Public Overrides Function ToBaseUnitDensity(Value As Decimal, Density As Density) As Decimal
