@@ -1,0 +1,6 @@
+namespace GalviNor.IBioref.ClientModel.DomainObjects.Components.Mills
+{
+    public interface ISawmill
+    {
+    }
+}

@@ -1,0 +1,6 @@
+namespace GalviNor.IBioref.ClientModel.DomainObjects.Components.Technologies.HydrogenProduction.SteamMethaneReforming
+{
+    public interface ISteamMethaneReforming
+    {
+    }
+}

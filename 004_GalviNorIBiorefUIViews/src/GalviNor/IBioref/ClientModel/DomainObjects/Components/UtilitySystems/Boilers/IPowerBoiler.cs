@@ -1,0 +1,6 @@
+namespace GalviNor.IBioref.ClientModel.DomainObjects.Components.UtilitySystems.Boilers
+{
+    public interface IPowerBoiler
+    {
+    }
+}

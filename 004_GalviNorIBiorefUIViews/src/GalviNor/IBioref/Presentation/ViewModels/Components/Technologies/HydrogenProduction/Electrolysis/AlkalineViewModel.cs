@@ -1,0 +1,8 @@
+using GalviNor.Common.Presentation;
+
+namespace GalviNor.IBioref.Presentation.ViewModels.Components.Technologies.HydrogenProduction.Electrolysis
+{
+    public class AlkalineViewModel : CustomViewModelBase
+    {
+    }
+}

@@ -1,0 +1,8 @@
+using GalviNor.Common.Presentation;
+
+namespace GalviNor.IBioref.Presentation.ViewModels.Components.UtilitySystems.AnaerobicDigestion
+{
+    public class AnaerobicDigestionViewModel : CustomViewModelBase
+    {
+    }
+}

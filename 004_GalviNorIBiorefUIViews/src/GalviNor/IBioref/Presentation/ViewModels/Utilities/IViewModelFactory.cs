@@ -1,0 +1,7 @@
+namespace GalviNor.IBioref.Presentation.ViewModels.Utilities
+{
+    public interface IViewModelFactory
+    {
+        IToolboxMenuViewModel CreateTypeMenuViewModel();
+    }
+}
