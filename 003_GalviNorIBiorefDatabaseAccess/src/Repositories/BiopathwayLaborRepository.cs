@@ -18,7 +18,7 @@ namespace GalviNor.IBioref.DatabaseAccess.Repositories
 
         public BiopathwayLaborRepository()
         {
-            BiorefDbContext repository = new BiorefDbContext();
+            BiorefDbContext repository = _BiorefDbContext;
             _DbModelCollection = repository.Set<BiopathwayLabor>();
         }
 

@@ -12,7 +12,7 @@ namespace GalviNor.IBioref.DatabaseAccess.Repositories
 
 		public BiopathwayModelRepository()
 		{
-			BiorefDbContext repository = new BiorefDbContext();
+			BiorefDbContext repository = _BiorefDbContext;
 			_DbModelCollection = repository.Set<BiopathwayModel>();
 		}
 

@@ -14,18 +14,17 @@ namespace GalviNor.IBioref.DatabaseAccess.Repositories
     /// </summary>
     public class CountrySubdivisionRepository: ModelRepository<CountrySubdivision, IClientModels.ICountrySubdivision>, ICountrySubdivisionRepository
     {
-        readonly private BiorefDbContext _BiorefDbContext;
         private DbSet<CountrySubdivision> _DbModelCollection;
 
         public CountrySubdivisionRepository()
         {
-            _BiorefDbContext = new BiorefDbContext();
             _DbModelCollection = _BiorefDbContext.Set<CountrySubdivision>();
         }
          
         /// <summary>
-        /// "new" hides the base method instead of overriding it. The base IEnumerable.GetEnumerator
-        /// calls the base version, so a foreach over the interface type gets no border coordinates.
+        /// "new" hides the base method instead of overriding it. The class lists the repository
+        /// interface again, so a foreach over the interface type gets this version too; only the
+        /// non-generic IEnumerable.GetEnumerator calls the base version.
         /// </summary>
         new public IEnumerator<ICountrySubdivision> GetEnumerator()
         {

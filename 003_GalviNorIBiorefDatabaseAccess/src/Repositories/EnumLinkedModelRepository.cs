@@ -14,13 +14,11 @@ namespace GalviNor.IBioref.DatabaseAccess.Repositories
         where T : EnumLinkedModel
         where TInterface : IClientModels.IEnumLinkedModel
     {
-        private readonly BiorefDbContext _BiorefDbContext;
         readonly private System.Data.Entity.DbSet<T> _DbModelCollection;
 
 
         public EnumLinkedModelRepository()
         {
-            _BiorefDbContext = new BiorefDbContext();
             _DbModelCollection = _BiorefDbContext.Set<T>();
         }
 

@@ -15,7 +15,7 @@ namespace GalviNor.IBioref.DatabaseAccess.Repositories
         where T : class, IClientModels.IModel
         where TInterface : IClientModels.IModel
     {
-        private readonly BiorefDbContext _BiorefDbContext;
+        protected readonly BiorefDbContext _BiorefDbContext;
         readonly private System.Data.Entity.DbSet<T> _DbModelCollection;
         /// <summary>
         /// Every read issues a COUNT query, and the value is not cached.

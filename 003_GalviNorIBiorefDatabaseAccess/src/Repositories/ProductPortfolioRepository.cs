@@ -18,7 +18,7 @@ namespace GalviNor.IBioref.DatabaseAccess.Repositories
 
         public ProductPortfolioRepository()
         {
-            var context = new BiorefDbContext();
+            var context = _BiorefDbContext;
             _DbModelCollection = context.Set<ProductPortfolio>();
         }
 

@@ -12,7 +12,7 @@ namespace GalviNor.IBioref.DatabaseAccess.Repositories
 
         public ProductTypeRepository()
         {
-            var context = new BiorefDbContext();
+            var context = _BiorefDbContext;
             _DbModelCollection = context.Set<ProductType>();
         }
 

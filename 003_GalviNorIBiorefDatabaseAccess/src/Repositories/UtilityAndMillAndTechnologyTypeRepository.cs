@@ -8,7 +8,8 @@ using IClientModels = GalviNor.IBioref.ClientModel.DatabaseAccess.Models;
 namespace GalviNor.IBioref.DatabaseAccess.Repositories
 {
     /// <summary>
-    /// This type is not EnumLinkedModel-based, so it defines its own EnumKey lookup.
+    /// This repository does not derive from EnumLinkedModelRepository, so it defines its own
+    /// EnumKey lookup.
     /// </summary>
     public class UtilityAndMillAndTechnologyTypeRepository: ModelRepository<UtilityAndMillAndTechnologyType, IClientModels.IUtilityAndMillAndTechnologyType>, IUtilityAndMillAndTechnologyTypeRepository
     {
@@ -16,7 +17,7 @@ namespace GalviNor.IBioref.DatabaseAccess.Repositories
 
         public UtilityAndMillAndTechnologyTypeRepository()
         {
-            var context = new BiorefDbContext();
+            var context = _BiorefDbContext;
             _DbModelCollection = context.Set<UtilityAndMillAndTechnologyType>();
         }
 

@@ -15,7 +15,7 @@ namespace GalviNor.IBioref.DatabaseAccess.Repositories
 
 		public WageRepository()
 		{
-			BiorefDbContext repository = new BiorefDbContext();
+			BiorefDbContext repository = _BiorefDbContext;
 			_DbModelCollection = repository.Set<Wage>();
 		}
 
