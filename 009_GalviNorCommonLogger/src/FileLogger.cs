@@ -1,5 +1,6 @@
 using System.Globalization;
 using System.Resources;
+using System.Runtime.CompilerServices;
 using NLog;
 using NLog.Config;
 using NLog.Targets;
@@ -20,13 +21,13 @@ public abstract class FileLogger : IFileLogger
    
     public abstract void Clean();
 
-    public virtual void Log(LogSeverity severity, ResourceManager resourceManager, string resourceName, string filePath = null, int lineNumber = -1, string memberName = null, params object[] param)
+    public virtual void Log(LogSeverity severity, ResourceManager resourceManager, string resourceName, [CallerFilePath] string filePath = null, [CallerLineNumber] int lineNumber = -1, [CallerMemberName] string memberName = null, params object[] param)
     {
         string fileName = GetFileName(filePath);
         _Logger.Log(MapSeverity(severity), GetMessage(resourceManager, resourceName, fileName, memberName, lineNumber, param));
     }
 
-    public virtual void Log(LogSeverity severity, string message, string filePath = null, int lineNumber = -1, string memberName = null, params object[] param)
+    public virtual void Log(LogSeverity severity, string message, [CallerFilePath] string filePath = null, [CallerLineNumber] int lineNumber = -1, [CallerMemberName] string memberName = null, params object[] param)
     {
         // With no resource manager, the message text itself is used as the format string.
         Log(severity, null, message, filePath, lineNumber, memberName, param);

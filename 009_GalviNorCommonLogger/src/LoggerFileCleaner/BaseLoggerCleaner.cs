@@ -17,17 +17,16 @@ public abstract class BaseLoggerCleaner : IBaseLoggerCleaner
         {
             throw new ArgumentNullException(nameof(fileTarget));
         }
-        try
         {
             // The file name layout may contain date parts, so it is rendered against the current
             // time to get today's path.
             LogEventInfo logEvent = new() { TimeStamp = DateTime.Now };
             string path = fileTarget.FileName.Render(logEvent);
-            // The rendered path is used as a folder, and its first listed file is the one removed.
-            DirectoryInfo folder = new(path);
+            // The first listed file in the log file's folder is the one removed; a failed delete
+            // throws rather than leaving the caller's loop to spin.
+            DirectoryInfo folder = new(Path.GetDirectoryName(path));
             FileInfo[] files = folder.GetFiles();
-            File.Delete(path+"/"+files[0].Name);
+            File.Delete(files[0].FullName);
         }
-        catch { }
     }
 } 
