@@ -226,9 +226,7 @@ namespace GalviNor.Common.Presentation
             get { return _ConcreteRangeDouble.Lower; }
             set
             {
-                // Despite the flag's name, the equality short-cut runs only when the flag is
-                // false; with it true every set raises notifications.
-                if (!_SkipPropertyChangeWhenEquals)
+                if (_SkipPropertyChangeWhenEquals)
                 {
                     if (_ConcreteRangeDouble.Lower.Equals(value))
                         return;
@@ -270,7 +268,7 @@ namespace GalviNor.Common.Presentation
             get { return _ConcreteRangeDouble.Upper; }
             set
             {
-                if (!_SkipPropertyChangeWhenEquals)
+                if (_SkipPropertyChangeWhenEquals)
                 {
                     if (_ConcreteRangeDouble.Upper.Equals(value))
                         return;
@@ -311,7 +309,7 @@ namespace GalviNor.Common.Presentation
             get { return _ConcreteRangeDouble.Lower; }
             set
             {
-                if (!_SkipPropertyChangeWhenEquals)
+                if (_SkipPropertyChangeWhenEquals)
                 {
                     // Skipped only when both ends already equal the value, so a range collapses to
                     // fixed even if Lower matched.

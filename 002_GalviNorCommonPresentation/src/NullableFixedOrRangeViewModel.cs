@@ -13,7 +13,7 @@ namespace GalviNor.Common.Presentation
                                               bool skipMinMaxRangeOrder = false,
                                               bool skipPropertyChangeWhenEquals = false)
                 : base(rangeDouble, propertyName,
-                       skipMinMaxRangeOrder, skipPropertyChangeWhenEquals)
+                       skipPropertyChangeWhenEquals, skipMinMaxRangeOrder)
         {
         }
         #endregion
