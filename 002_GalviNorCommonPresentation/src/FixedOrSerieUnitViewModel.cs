@@ -105,9 +105,17 @@ namespace GalviNor.Common.Presentation
         protected override void HandleSerieCollectionChanged(object sender, NotifyCollectionChangedEventArgs e)
         {
             if (_IsUpdatingCurrentUnit)
+            {
+                // The rows rebuilt in the new unit still write their edits back.
+                foreach (DoubleItem item in e.NewItems ?? new DoubleItem[0])
+                    item.PropertyChanged += HandleSerieItemChanged;
                 return;
+            }
 
             base.HandleSerieCollectionChanged(sender, e);
+
+            // The base handler mirrors the shown values; store them in the base unit instead.
+            HandleSerieItemChanged(sender, null);
         }
 
         /// <summary>

@@ -102,7 +102,6 @@ namespace GalviNor.Common.Presentation
 
                 Serie.Clear();
                 base.Value = value;
-                Serie.Add(new NullableDoubleItem(value));
 
                 RaisePropertyChanged(ValuePropertyName);
                 RaisePropertyChanged(SeriePropertyName);
@@ -171,10 +170,21 @@ namespace GalviNor.Common.Presentation
         {
             if (_IsUpdatingCurrentUnit)
             {
+                // The rows rebuilt in the new unit still write their edits back.
+                foreach (NullableDoubleItem item in e.NewItems ?? new NullableDoubleItem[0])
+                {
+                    item.PropertyChanged += HandleSerieItemChanged;
+                }
                 return;
             }
 
             base.HandleSerieCollectionChanged(sender, e);
+
+            // The base handler stores an added row as shown; store it in the base unit instead.
+            if (e.Action == NotifyCollectionChangedAction.Add && e.NewItems?.Count == 1 && ((NullableDoubleItem)e.NewItems[0]).Value is double shown)
+            {
+                _ConcreteSerieDouble.Serie[_ConcreteSerieDouble.Serie.Count - 1] = UnitsConverter.Convert(shown, CurrentUnit, _BasedUnit);
+            }
         }
 
         /// <summary>

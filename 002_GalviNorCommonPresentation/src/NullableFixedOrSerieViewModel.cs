@@ -256,6 +256,9 @@ namespace GalviNor.Common.Presentation
 
         protected virtual void HandleSerieCollectionChanged(object sender, NotifyCollectionChangedEventArgs e)
         {
+            // The row count decides CanDeleteRow, and the command re-queries only when told.
+            (_DeleteRowCommand as RelayCommand)?.NotifyCanExecuteChanged();
+
             if (_IsSwitchingFromSerieToFixed)
             {
                 return;
