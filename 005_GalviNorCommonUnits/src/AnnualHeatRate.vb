@@ -346,13 +346,13 @@ Public Class AnnualHeatRate
 
             Public Overrides Function FromBaseUnit(ByVal value As Decimal) As Decimal
                 If value >= Decimal.MaxValue - 1000D Then Return Decimal.MaxValue
-                Return value * MMBTU_TO_GIGAJOULE
+                Return value / MMBTU_TO_GIGAJOULE
             End Function
 
             Public Overrides Function ToBaseUnit(ByVal value As Decimal) As Decimal
                 If value >= Decimal.MaxValue - 1000D Then Return Decimal.MaxValue
 
-                Return value / MMBTU_TO_GIGAJOULE
+                Return value * MMBTU_TO_GIGAJOULE
             End Function
         End Class
 

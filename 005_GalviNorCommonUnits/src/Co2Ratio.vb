@@ -168,7 +168,7 @@ Public Class Co2Ratio
                 If mobjHHV.Value = 0 Then
                     Return mdecBaseValue.Equals(.mdecBaseValue) And mobjHHV.Equals(.mobjHHV)
                 Else
-                    Return mdecBaseValue.Equals(.Value(mobjCurrentUnit)) And mobjHHV.Equals(.HHV)
+                    Return mdecBaseValue.Equals(.mdecBaseValue) And mobjHHV.Equals(.HHV)
                 End If
             End With
         Else : Return MyBase.Equals(obj)

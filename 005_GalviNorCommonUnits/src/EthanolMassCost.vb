@@ -102,7 +102,7 @@ Public Class EthanolMassCost
         Public Shared DollarPerMetricTon As Unit = New mDollarPerMetricton
         Public Shared DollarPerCubicMeter As Unit = New mDollarPerCubicMeter
         Public Shared DollarPerUSGallon As Unit = New mDollarPerUSGallon
-        Private Const KILOGRAM_TO_ETHANOL_USGALLON As Decimal = 0.00000298669048952955D
+        Private Const KILOGRAM_TO_ETHANOL_USGALLON As Decimal = 1D / 2.98669048952955D
 #End Region
 #Region "Constructors"
         ''' <summary>

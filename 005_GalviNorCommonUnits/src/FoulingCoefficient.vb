@@ -287,12 +287,12 @@ Public Class FoulingCoefficient
 
 
             Public Overrides Function FromBaseUnit(value As Decimal) As Decimal
-                ' For example, 0.001 in the base unit reads as 150.62383 (h·m²·°C)/cal.
-                Return value * CAL_SEC_CENTIMETRE_TO_KILOJOULE
+                ' One hour is 3600 s, so 0.001 in the base unit reads as 0.0000041839953 (h·m²·°C)/cal.
+                Return value * CAL_SEC_METRE_TO_KILOJOULE / SECONDS_TO_HOUR
             End Function
 
             Public Overrides Function ToBaseUnit(value As Decimal) As Decimal
-                Return value / CAL_SEC_CENTIMETRE_TO_KILOJOULE
+                Return value / CAL_SEC_METRE_TO_KILOJOULE * SECONDS_TO_HOUR
             End Function
         End Class
 #End Region

@@ -318,7 +318,7 @@ Public Class HeatLoad
                 Return New List(Of IUnit) From {KiloWatt, BTUPerHours, MMBTUPerHour, MMBTUPerYear,
                                        GigaJoulePerHour, KilocaloriePerHour, KiloJoulePerHour,
                                        KiloJoulePerMinute, MegaJoulePerHour,
-                                       MegaWatt, BHP, MMBTUPerHour, MMBTUPerYear}
+                                       MegaWatt, BHP}
             End Get
         End Property
 

@@ -282,7 +282,7 @@ Public Class HeatTransferCoefficient
     Protected Class mCalPerSecondSquareCentimetreCelsius
       Inherits Unit
       Public Sub New()
-        MyBase.New("cal/(h·m²·°C)", "CalPerSecondSquareCentimetreCelsius")
+        MyBase.New("cal/(s·cm²·°C)", "CalPerSecondSquareCentimetreCelsius")
       End Sub
       Public Overrides ReadOnly Property MeasurementSystem() As enumMeasurementSystem
         Get

@@ -91,7 +91,7 @@ Public Class MassFlow
     ''' <param name="Cp">Cp</param>
     ''' <param name="Delta">DT</param>
     Public Sub New(ByVal Duty As HeatLoad, ByVal Cp As SpecificHeat, ByVal Delta As DeltaTemperature)
-        Me.New(Duty(HeatLoad.Unit.KiloWatt) / Cp(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * Delta(DeltaTemperature.Unit.Celsius), Unit.KiloPerSecond)
+        Me.New(Duty(HeatLoad.Unit.KiloWatt) / (Cp(SpecificHeat.Unit.KiloJoulePerKilogramCelsius) * Delta(DeltaTemperature.Unit.Celsius)), Unit.KiloPerSecond)
     End Sub
 
     ''' <summary>

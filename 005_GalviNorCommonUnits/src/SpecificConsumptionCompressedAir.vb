@@ -97,8 +97,8 @@ Public Class SpecificConsumptionCompressedAir
         ''' </summary>
         Private Const KW_PER_100ACFM__TO__HP_PER_100SCFM As Decimal = 1.34102209D
         ''' <summary>
-        ''' FromBaseUnit multiplies by this factor and ToBaseUnit divides by it. For example, 10
-        ''' kW per 100 ACFM gives about 0.4723 in kW/(m³/s).
+        ''' The m³/s in 100 cfm. FromBaseUnit divides by this factor and ToBaseUnit multiplies by
+        ''' it. For example, 10 kW per 100 ACFM gives about 211.7 in kW/(m³/s).
         ''' </summary>
         Private Const KW_PER_100ACFM__TO__KW_PER_SM3_PER_SEC As Decimal = 0.0472310084492873483166717449D
         Public Shared KWPer100ACFM As SpecificConsumptionCompressedAir.Unit = New mKWPer100ACFM()
@@ -212,11 +212,11 @@ Public Class SpecificConsumptionCompressedAir
             End Property
 
             Public Overrides Function FromBaseUnit(ByVal Value As Decimal) As Decimal
-                Return Value * KW_PER_100ACFM__TO__KW_PER_SM3_PER_SEC
+                Return Value / KW_PER_100ACFM__TO__KW_PER_SM3_PER_SEC
             End Function
 
             Public Overrides Function ToBaseUnit(ByVal Value As Decimal) As Decimal
-                Return Value / KW_PER_100ACFM__TO__KW_PER_SM3_PER_SEC
+                Return Value * KW_PER_100ACFM__TO__KW_PER_SM3_PER_SEC
             End Function
         End Class
     End Class

@@ -143,7 +143,7 @@ Public Class ThermalConductivity
         ''' unit, and 3.462 converts back to 2.
         ''' </summary>
         Private Const WattPerMetreCelsiusToBTUPerHourFeetFahrenheit As Decimal = 1731D / 1000D
-        Private Const WattPerMetreCelsiusToWattPerMetreKelvin As Decimal = 100
+        Private Const WattPerMetreCelsiusToWattPerMetreKelvin As Decimal = 1
 
         ''' <summary>
         ''' Not a SI unit

@@ -37,7 +37,7 @@ Public Class VolumeFlowGas
             'retourner la valeur dans l'unité courante pour la propriété
             Dim currentUnit = TryCast(mobjCurrentUnit, AbstractVolumeFlow.Unit)
             If currentUnit IsNot Nothing Then
-                Return MyBase.Value(currentUnit)
+                Return Me.Value(currentUnit)
             Else
                 Return Me.Value(CType(mobjCurrentUnit, AbstractVolumeFlow.Unit))
             End If
@@ -106,15 +106,15 @@ Public Class VolumeFlowGas
     End Sub
 
     Public Sub New(CubicMeterFlow As Decimal, Density As Density, MolarMass As MolecularWeight, Unit As AbstractVolumeFlow.Unit)
-        MyBase.New(CubicMeterFlow / Density(GalviNor.Common.Units.Density.Unit.KiloPerCubicMeter), Density)
+        MyBase.New(CubicMeterFlow * Density(GalviNor.Common.Units.Density.Unit.KiloPerCubicMeter), Density)
 
         Me.mdecMolecularWeight = New MolecularWeight(MolarMass)
 
         If GalviNor.Common.Units.UnitUtil.IsValidDenominator(MolarMass(GalviNor.Common.Units.MolecularWeight.Unit.GramPerMol)) Then
-            ' Worked example: a flow of 10 with 2 kg/m³ and 25 g/mol gives 10 / 2 × 1000 / 25
-            ' = 200 moles. A molar mass that is not a valid denominator leaves the mole count
+            ' Worked example: a flow of 10 with 2 kg/m³ and 25 g/mol gives 10 × 2 × 1000 / 25
+            ' = 800 moles. A molar mass that is not a valid denominator leaves the mole count
             ' at the MaxValue sentinel.
-            mdecNumberOfMoles = (CubicMeterFlow / Density(GalviNor.Common.Units.Density.Unit.KiloPerCubicMeter) * 1000D) / mdecMolecularWeight(GalviNor.Common.Units.MolecularWeight.Unit.GramPerMol)
+            mdecNumberOfMoles = (CubicMeterFlow * Density(GalviNor.Common.Units.Density.Unit.KiloPerCubicMeter) * 1000D) / mdecMolecularWeight(GalviNor.Common.Units.MolecularWeight.Unit.GramPerMol)
         Else
             Me.mdecNumberOfMoles = Decimal.MaxValue
         End If

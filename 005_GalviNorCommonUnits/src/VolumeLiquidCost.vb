@@ -29,7 +29,7 @@ Public Class VolumeLiquidCost
 
     Public Overrides ReadOnly Property GetBaseUnit As AMeasure.Unit
         Get
-            Return _GetBaseUnit
+            Return Unit.BaseUnit
         End Get
     End Property
 
