@@ -1,0 +1,6 @@
+namespace GalviNor.IBioref.Presentation.ViewModels.Charts
+{
+    public class PieChartsViewModel : ChartsViewModel
+    {
+    }
+}
