@@ -1,0 +1,60 @@
+using System.ComponentModel;
+using System.IO;
+using GalviNor.IBioref.Presentation.ViewModels;
+
+namespace GalviNor.IBioref.ClientModel.DataAccess
+{
+    /// <summary>
+    /// Keeps a copy of the main window's current document in the application folder, written at
+    /// start and again each time another document becomes current.
+    /// </summary>
+    public class BackupService : IBackupService
+    {
+        private readonly MainWindowViewModel _MainWindowViewModel;
+
+        public BackupService(MainWindowViewModel mainWindowViewModel)
+        {
+            _MainWindowViewModel = mainWindowViewModel;
+        }
+
+        public void Start()
+        {
+            _MainWindowViewModel.PropertyChanged += HandleMainWindowPropertyChanged;
+            SaveBackup();
+        }
+
+        public void Stop(bool isNormalExit)
+        {
+            _MainWindowViewModel.PropertyChanged -= HandleMainWindowPropertyChanged;
+
+            // After a crash the copy stays, so the next start can restore it.
+            if (isNormalExit)
+            {
+                File.Delete(ApplicationFolder.BackupFilePath);
+            }
+        }
+
+        private void HandleMainWindowPropertyChanged(object sender, PropertyChangedEventArgs e)
+        {
+            if (e.PropertyName == nameof(MainWindowViewModel.CurrentDocument))
+            {
+                SaveBackup();
+            }
+        }
+
+        /// <summary>
+        /// With no current document there is nothing to keep, and an earlier copy is left as is.
+        /// </summary>
+        private void SaveBackup()
+        {
+            var document = _MainWindowViewModel.CurrentDocument;
+            if (document == null)
+            {
+                return;
+            }
+
+            Directory.CreateDirectory(ApplicationFolder.FullPath);
+            document.Save(ApplicationFolder.BackupFilePath);
+        }
+    }
+}

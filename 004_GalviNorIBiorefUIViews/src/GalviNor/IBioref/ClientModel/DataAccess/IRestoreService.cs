@@ -1,0 +1,7 @@
+namespace GalviNor.IBioref.ClientModel.DataAccess
+{
+    public interface IRestoreService
+    {
+        void Restore();
+    }
+}
