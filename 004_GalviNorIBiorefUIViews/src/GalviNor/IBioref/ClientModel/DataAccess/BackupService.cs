@@ -1,3 +1,4 @@
+using System;
 using System.ComponentModel;
 using System.IO;
 using GalviNor.IBioref.Presentation.ViewModels;
@@ -6,7 +7,10 @@ namespace GalviNor.IBioref.ClientModel.DataAccess
 {
     /// <summary>
     /// Keeps a copy of the main window's current document in the application folder, written at
-    /// start and again each time another document becomes current.
+    /// start and again each time another document becomes current. The main window ends the
+    /// process with Environment.Exit when it closes, so the application's OnExit does not run
+    /// then; the process exit counts as the normal exit instead. The crash handlers stop the
+    /// backup first, so a crash keeps the copy.
     /// </summary>
     public class BackupService : IBackupService
     {
@@ -20,18 +24,25 @@ namespace GalviNor.IBioref.ClientModel.DataAccess
         public void Start()
         {
             _MainWindowViewModel.PropertyChanged += HandleMainWindowPropertyChanged;
+            AppDomain.CurrentDomain.ProcessExit += HandleProcessExit;
             SaveBackup();
         }
 
         public void Stop(bool isNormalExit)
         {
             _MainWindowViewModel.PropertyChanged -= HandleMainWindowPropertyChanged;
+            AppDomain.CurrentDomain.ProcessExit -= HandleProcessExit;
 
             // After a crash the copy stays, so the next start can restore it.
             if (isNormalExit)
             {
                 File.Delete(ApplicationFolder.BackupFilePath);
             }
+        }
+
+        private void HandleProcessExit(object sender, EventArgs e)
+        {
+            Stop(true);
         }
 
         private void HandleMainWindowPropertyChanged(object sender, PropertyChangedEventArgs e)
