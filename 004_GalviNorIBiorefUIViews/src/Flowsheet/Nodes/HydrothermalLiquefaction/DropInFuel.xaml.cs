@@ -1,7 +1,6 @@
 using System.Windows;
 using System.Windows.Controls;
 using GalviNor.IBioref.UI.Export;
-using GalviNor.IBioref.UI.Util;
 using GalviNor.IBioref.UI.ViewModels.Flowsheet.Nodes.HydrothermalLiquefaction;
 using GalviNor.IBioref.UI.Views.Flowsheet.UserControls;
 
