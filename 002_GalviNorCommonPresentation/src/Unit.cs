@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using GalviNor.Common.Units;
+using UnitType = GalviNor.Common.Units.enumUnitType;
 
 namespace GalviNor.Common.Presentation
 {
