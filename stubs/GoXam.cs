@@ -3,7 +3,6 @@
 using System;
 using System.Collections.Generic;
 using System.Windows;
-using System.Windows.Controls;
 using System.Windows.Media;
 using Northwoods.GoXam.Tool;
 
@@ -12,7 +11,7 @@ namespace Northwoods.GoXam
     /// <summary>
     /// Diagram control: hosts its panel and hands itself to the tools set on it.
     /// </summary>
-    public class Diagram : Control
+    public class Diagram : FrameworkElement
     {
         private readonly List<Link> _Links = new List<Link>();
         private CommandHandler _CommandHandler;
@@ -166,6 +165,14 @@ namespace Northwoods.GoXam
             base.OnRenderSizeChanged(sizeInfo);
             var old = new Rect(_Position, new Size(sizeInfo.PreviousSize.Width / _Scale, sizeInfo.PreviousSize.Height / _Scale));
             RaiseViewportBoundsChanged(old);
+        }
+
+        /// <summary>
+        /// Draws nothing visible; the transparent fill lets the diagram receive the mouse.
+        /// </summary>
+        protected override void OnRender(DrawingContext drawingContext)
+        {
+            drawingContext.DrawRectangle(Brushes.Transparent, null, new Rect(RenderSize));
         }
 
         private void RaiseViewportBoundsChanged(Rect old)

@@ -13,7 +13,7 @@ namespace Microsoft.Maps.MapControl.WPF
     /// <summary>
     /// Map view: a centre and a zoom level, over the pins and shapes placed in Children.
     /// </summary>
-    public class Map : Control
+    public class Map : FrameworkElement
     {
         private readonly Canvas _Host = new Canvas();
         private double _ZoomLevel = 1;
