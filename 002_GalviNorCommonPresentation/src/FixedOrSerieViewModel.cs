@@ -142,9 +142,9 @@ namespace GalviNor.Common.Presentation
                 _ConcreteSerieDouble.Serie.Add(firstValue);
 
                 Serie.Clear();
-                // This new item is not hooked to HandleSerieItemChanged, so edits to it do not
-                // reach the stored list.
-                Serie.Add(new DoubleItem(firstValue));
+                var firstItem = new DoubleItem(firstValue);
+                firstItem.PropertyChanged += HandleSerieItemChanged;
+                Serie.Add(firstItem);
             }
 
             // A list of zero or one values starts as fixed.

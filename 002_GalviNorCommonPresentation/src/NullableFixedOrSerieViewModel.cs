@@ -190,7 +190,9 @@ namespace GalviNor.Common.Presentation
                 _ConcreteSerieDouble.Serie.Add(firstValue);
 
                 Serie.Clear();
-                Serie.Add(new NullableDoubleItem(firstValue));
+                var firstItem = new NullableDoubleItem(firstValue);
+                firstItem.PropertyChanged += HandleSerieItemChanged;
+                Serie.Add(firstItem);
             }
 
             // Assigned through the setter, so its side effects run: false adds a null entry when
