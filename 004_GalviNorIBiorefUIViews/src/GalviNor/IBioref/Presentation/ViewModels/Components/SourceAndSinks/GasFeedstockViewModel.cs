@@ -1,6 +1,7 @@
 using GalviNor.Common.Presentation;
 using GalviNor.IBioref.ClientModel.Utilities.Services;
 using GalviNor.IBioref.CultureManagement;
+using IDialogService = GalviNor.IBioref.ClientModel.Utilities.Services.IDialogService;
 
 namespace GalviNor.IBioref.Presentation.ViewModels.Components.SourceAndSinks
 {
