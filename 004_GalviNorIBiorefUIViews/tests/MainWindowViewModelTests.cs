@@ -49,14 +49,14 @@ namespace GalviNor.IBioref.UI.Tests
         }
 
         [Theory]
-        [InlineData(false, MessageBoxResponseType.No, false, 0)]
-        [InlineData(true, MessageBoxResponseType.Yes, false, 1)]
-        [InlineData(true, MessageBoxResponseType.No, true, 1)]
-        public void CloseWindow_AsksOnlyWithADocumentOpen_AndCancelsUnlessYes(bool isDocumentOpen, MessageBoxResponseType answer, bool isCancelled, int questionCount)
+        [InlineData(false, false, false, 0)]
+        [InlineData(true, true, false, 1)]
+        [InlineData(true, false, true, 1)]
+        public void CloseWindow_AsksOnlyWithADocumentOpen_AndCancelsUnlessYes(bool isDocumentOpen, bool answersYes, bool isCancelled, int questionCount)
         {
             var viewModel = new MainWindowViewModel(_DialogService, new ApplicationFileLogger());
             viewModel.CurrentDocument = isDocumentOpen ? new XDocument(new XElement("Site")) : null;
-            _DialogService.Answer = answer;
+            _DialogService.Answer = answersYes ? MessageBoxResponseType.Yes : MessageBoxResponseType.No;
             var e = new CancelEventArgs();
 
             viewModel.CloseWindow(e);

@@ -1,6 +1,8 @@
 using System.Collections.Generic;
 using System.Globalization;
+using System.IO;
 using System.Linq;
+using System.Reflection;
 using System.Resources;
 
 namespace GalviNor.IBioref.CultureManagement
@@ -13,7 +15,7 @@ namespace GalviNor.IBioref.CultureManagement
     {
         private const string EnglishCultureName = "en-US";
 
-        private static readonly Dictionary<string, ResourceManager> _ResourceManagers = new Dictionary<string, ResourceManager>();
+        private static readonly Dictionary<string, ResourceSet> _ResourceSets = new Dictionary<string, ResourceSet>();
 
         /// <summary>
         /// The culture the strings are read in: Key is its name in its own language, Value its
@@ -23,11 +25,13 @@ namespace GalviNor.IBioref.CultureManagement
             ToCurrentCulture(CultureInfo.CurrentUICulture.TwoLetterISOLanguageName == "fr" ? CultureInfo.CurrentUICulture.Name : EnglishCultureName);
 
         /// <summary>
-        /// A key that the file does not hold gives null.
+        /// Reads the key in the current culture's language, or in English when that language's
+        /// file does not hold it. A key that neither holds gives null.
         /// </summary>
         public static string GetResourceString(string resourceFile, string key)
         {
-            return GetResourceManager(resourceFile).GetString(key, new CultureInfo(CurrentCulture.Value));
+            var languageName = new CultureInfo(CurrentCulture.Value).TwoLetterISOLanguageName;
+            return GetResourceSet(resourceFile, languageName)?.GetString(key) ?? GetResourceSet(resourceFile, null).GetString(key);
         }
 
         /// <summary>
@@ -48,22 +52,45 @@ namespace GalviNor.IBioref.CultureManagement
         }
 
         /// <summary>
-        /// The resource's full name depends on the project's root namespace, so it is found by
-        /// its file name among the program's resources.
+        /// English is in the program's assembly, another language in its satellite assembly
+        /// (e.g. fr/); a language with none gives null. The resources are read directly rather
+        /// than through a ResourceManager, which reads the assembly's attributes and so needs
+        /// WPF to be loadable. The full name depends on the project's root namespace, so it is
+        /// found by the file name.
         /// </summary>
-        private static ResourceManager GetResourceManager(string resourceFile)
+        private static ResourceSet GetResourceSet(string resourceFile, string languageName)
         {
-            lock (_ResourceManagers)
+            lock (_ResourceSets)
             {
-                if (!_ResourceManagers.TryGetValue(resourceFile, out var resourceManager))
+                var cacheKey = resourceFile + "." + languageName;
+                if (!_ResourceSets.TryGetValue(cacheKey, out var resourceSet))
                 {
-                    var assembly = typeof(ResourceManagerService).Assembly;
-                    var resourceName = assembly.GetManifestResourceNames().Single(name => name.EndsWith("." + resourceFile + ".resources"));
-                    resourceManager = new ResourceManager(resourceName.Substring(0, resourceName.Length - ".resources".Length), assembly);
-                    _ResourceManagers[resourceFile] = resourceManager;
+                    var assembly = GetAssembly(languageName);
+                    var suffix = "." + resourceFile + (languageName == null ? "" : "." + languageName) + ".resources";
+                    var resourceName = assembly?.GetManifestResourceNames().SingleOrDefault(name => name.EndsWith(suffix));
+                    resourceSet = resourceName == null ? null : new ResourceSet(assembly.GetManifestResourceStream(resourceName));
+                    _ResourceSets[cacheKey] = resourceSet;
                 }
 
-                return resourceManager;
+                return resourceSet;
+            }
+        }
+
+        private static Assembly GetAssembly(string languageName)
+        {
+            var assembly = typeof(ResourceManagerService).Assembly;
+            if (languageName == null)
+            {
+                return assembly;
+            }
+
+            try
+            {
+                return assembly.GetSatelliteAssembly(new CultureInfo(languageName));
+            }
+            catch (FileNotFoundException)
+            {
+                return null;
             }
         }
     }

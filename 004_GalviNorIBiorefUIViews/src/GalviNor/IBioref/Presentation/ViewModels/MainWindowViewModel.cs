@@ -5,6 +5,7 @@ using GalviNor.Common;
 using GalviNor.Common.Logger;
 using GalviNor.IBioref.ClientModel.Utilities.Services;
 using GalviNor.IBioref.CultureManagement;
+using GalviNor.IBioref.Presentation.ViewModels.Utilities;
 
 namespace GalviNor.IBioref.Presentation.ViewModels
 {
@@ -14,13 +15,17 @@ namespace GalviNor.IBioref.Presentation.ViewModels
     /// </summary>
     public class MainWindowViewModel : BindableBase
     {
-        private readonly IDialogService _DialogService;
+        private readonly IUIUtilityFactory _UIUtilityFactory;
         private readonly IFileLogger _Logger;
         private XDocument _CurrentDocument;
 
-        public MainWindowViewModel(IDialogService dialogService, IFileLogger logger)
+        /// <summary>
+        /// The dialog service is created from the factory when a message is shown, so building
+        /// the view model builds no dialog.
+        /// </summary>
+        public MainWindowViewModel(IUIUtilityFactory uiUtilityFactory, IFileLogger logger)
         {
-            _DialogService = dialogService;
+            _UIUtilityFactory = uiUtilityFactory;
             _Logger = logger;
             Menu = new MenuViewModel(this);
         }
@@ -54,7 +59,7 @@ namespace GalviNor.IBioref.Presentation.ViewModels
                 _Logger.Log(severity, exception);
             }
 
-            _DialogService.ShowMessageBox(
+            _UIUtilityFactory.CreateDialogService().ShowMessageBox(
                 exception?.Message ?? source,
                 ResourceManagerService.GetResourceString("GenericResource", "Error"),
                 MessageBoxButtons.OK,
@@ -71,7 +76,7 @@ namespace GalviNor.IBioref.Presentation.ViewModels
                 return;
             }
 
-            var result = _DialogService.ShowMessageBox(
+            var result = _UIUtilityFactory.CreateDialogService().ShowMessageBox(
                 ResourceManagerService.GetResourceString("GenericResource", "MainWindow_CloseConfirmationMessage"),
                 ResourceManagerService.GetResourceString("GenericResource", "MainWindow_CloseConfirmationTitle"),
                 MessageBoxButtons.YesNo,

@@ -1,17 +1,10 @@
-using GalviNor.IBioref.ClientModel.DataAccess;
-using GalviNor.IBioref.UI.Views;
-
 namespace GalviNor.IBioref.UI.CompositionRoot
 {
     /// <summary>
-    /// Builds the main window and the services that start-up and exit use.
+    /// Marks the factory of the main window. App uses the class itself; the interface names no
+    /// member, since a member returning the window would make the class need WPF to load.
     /// </summary>
     public interface IMainWindowFactory
     {
-        MainWindow CreateInstance();
-
-        IBackupService CreateBackupService();
-
-        IRestoreService CreateRestoreService();
     }
 }

@@ -10,10 +10,13 @@ namespace GalviNor.IBioref.UI.CompositionRoot
 {
     public class UtilitiesInstaller : IWindsorInstaller
     {
+        /// <summary>
+        /// The dialog service comes from the UI utility factory, as the view models get it.
+        /// </summary>
         public void Install(IWindsorContainer container, IConfigurationStore store)
         {
             container.Register(
-                Component.For<IDialogService>().UsingFactoryMethod(kernel => kernel.Resolve<IUIUtilityFactory>().CreateDialogService()),
+                Component.For<IDialogService>().UsingFactoryMethod(kernel => kernel.Resolve<IUIUtilityFactory>().CreateDialogService()).LifestyleTransient(),
                 Component.For<IFileLogger>().ImplementedBy<ApplicationFileLogger>().LifestyleSingleton());
         }
     }
