@@ -91,7 +91,7 @@ Public MustInherit Class AMeasure
 #Region "Propriétés publiques"
     Public Property Value() As Decimal
         Get
-            Return Me.Value(mobjCurrentUnit)
+            Return Me(mobjCurrentUnit)
         End Get
         Set(ByVal value As Decimal)
             mdecValueBaseUnit = value
@@ -217,7 +217,7 @@ Public MustInherit Class AMeasure
             Return Me.mdecValueBaseUnit.ToString()
         Else
             ' No separator is inserted between the number and the symbol.
-            Return Me.Value(mobjCurrentUnit).ToString() & mobjCurrentUnit.ToString()
+            Return Me(mobjCurrentUnit).ToString() & mobjCurrentUnit.ToString()
         End If
     End Function
 

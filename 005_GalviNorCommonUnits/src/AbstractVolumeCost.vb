@@ -41,10 +41,6 @@ Public MustInherit Class AbstractVolumeCost
         mobjDensity = New Density(Base.mobjDensity, Proposed.mobjDensity)
     End Sub
 
-    Public Overrides Function Clone() As Object
-        Return Me.MemberwiseClone()
-    End Function
-
     Public MustInherit Class Unit
         Inherits AMeasure.Unit
 

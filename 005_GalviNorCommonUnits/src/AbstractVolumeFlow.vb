@@ -26,7 +26,7 @@ Public MustInherit Class AbstractVolumeFlow : Inherits AMeasure
         Get
             ' Reads in the current unit. See Value(unit) for the cases that return
             ' Decimal.MaxValue.
-            Return Me.Value(mobjCurrentUnit)
+            Return Me(mobjCurrentUnit)
         End Get
         Set(ByVal Value As Decimal)
             ' The number is stored as kg/s exactly as given, with no conversion from the
@@ -472,12 +472,6 @@ Public MustInherit Class AbstractVolumeFlow : Inherits AMeasure
                 Units.Add(LitrePerHour)
                 Units.Add(LitrePerDay)
                 Units.Add(LitrePerYear)
-
-                Units.Add(PoundsPerSeconde)
-                Units.Add(PoundsPerMinute)
-                Units.Add(PoundsPerHour)
-                Units.Add(PoundsPerDay)
-                Units.Add(PoundsPerYear)
 
                 Units.Add(PoundsPerSeconde)
                 Units.Add(PoundsPerMinute)

@@ -250,7 +250,7 @@ Public Class ElectricPower
         ''' </summary>
         Public Overrides ReadOnly Property AllUnits() As IEnumerable(Of IUnit)
             Get
-                Return New List(Of IUnit) From {KiloWatt, MegaWatt, GigaWatt, HorsePower, BaseUnit, KiloJoulePerMinute, KiloJoulePerHour, KiloJoulePerDay,
+                Return New List(Of IUnit) From {KiloWatt, MegaWatt, GigaWatt, HorsePower, KiloJoulePerMinute, KiloJoulePerHour, KiloJoulePerDay,
                     KiloJoulePerYear, MegaJoulePerMinute, MegaJoulePerHour, MegaJoulePerDay, MegaJoulePerYear, GigaJoulePerMinute, GigaJoulePerHour, GigaJoulePerDay,
                     GigaJoulePerYear, BoilerHorsepower, BtuPerMinute, BtuPerHour, BtuPerDay, BtuPerYear,
                     MMBtuPerMinute, MMBtuPerHour, MMBtuPerDay, MMBtuPerYear}

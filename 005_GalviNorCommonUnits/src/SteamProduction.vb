@@ -619,7 +619,7 @@ Public Class SteamProduction
         If mobjCurrentUnit Is Nothing Then Return mdecValueBaseUnit.ToString
         ' Prints 2 decimals plus the unit's DecimalPrecisionBonus. The enthalpie and the base
         ' value are always printed with 2 decimals.
-        Return (FormatNumber(Me.Value(mobjCurrentUnit), 2 + mobjCurrentUnit.DecimalPrecisionBonus, Nothing) & mobjCurrentUnit.Symbol & " @ Enthalpie=" & FormatNumber(mdecEnthalpie, 2, Nothing) & " Base unit=" & FormatNumber(mdecValueBaseUnit, 2, Nothing) & Me.GetBaseUnit.Symbol)
+        Return (FormatNumber(Me(mobjCurrentUnit), 2 + mobjCurrentUnit.DecimalPrecisionBonus, Nothing) & mobjCurrentUnit.Symbol & " @ Enthalpie=" & FormatNumber(mdecEnthalpie, 2, Nothing) & " Base unit=" & FormatNumber(mdecValueBaseUnit, 2, Nothing) & Me.GetBaseUnit.Symbol)
     End Function
 
     ''' <summary>

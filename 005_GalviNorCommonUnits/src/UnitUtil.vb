@@ -284,7 +284,7 @@ Public Module UnitUtil
     ''' capture the unqualified IsValidNumber(x) calls made inside the measure classes.
     ''' </summary>
     <Runtime.CompilerServices.Extension()>
-    Public Function IsValidNumber(ByVal Value As HeatLoad) As Boolean
+    Friend Function IsValidNumber(ByVal Value As HeatLoad) As Boolean
         Return IsValidNumber(CType(Value, AMeasure))
     End Function
 

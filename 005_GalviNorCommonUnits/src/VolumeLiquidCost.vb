@@ -27,6 +27,10 @@ Public Class VolumeLiquidCost
         MyBase.New(Base, Proposed)
     End Sub
 
+    Public Overrides Function Clone() As Object
+        Return New VolumeLiquidCost(Me)
+    End Function
+
     Public Overrides ReadOnly Property GetBaseUnit As AMeasure.Unit
         Get
             Return Unit.BaseUnit

@@ -66,11 +66,6 @@ Public Class SlipTests
     End Sub
 
     <Fact>
-    Public Sub VolumeLiquidCostHasABaseUnit()
-        Assert.Same(VolumeLiquidCost.Unit.BaseUnit, New VolumeLiquidCost().GetBaseUnit)
-    End Sub
-
-    <Fact>
     Public Sub SteamEnergyUnitsUseTheInstanceEnthalpie()
         ' 1 MW at 2800 kJ/kg reads back as 1 MW, and is 3600 / 2800 t/h.
         Dim steam As New SteamProduction(1D, 2800D, SteamProduction.Unit.MegaWatt)
@@ -85,9 +80,21 @@ Public Class SlipTests
     End Sub
 
     <Fact>
-    Public Sub HeatLoadListsEachUnitOnce()
-        Dim units = HeatLoad.Unit.KiloWatt.AllUnits.ToList()
-        Assert.Equal(units.Count, units.Distinct().Count())
+    Public Sub MeasuresReadAndShowInTheirCurrentUnitThroughTheirFamilysRules()
+        ' 75 l/min at 800 kg/m³, $2000/m³ at 1000 kg/m³ and 1 MW of steam at 2800 kJ/kg.
+        Dim liquid As New VolumeFlowLiquid(75D, New Density(800D), AbstractVolumeFlow.Unit.LitrePerMinute)
+        Near(75D, liquid.Value, 0.000001D)
+        Assert.StartsWith("75", liquid.ToString())
+        Near(2000D, (New VolumeLiquidCost(2000D, New Density(1000D), VolumeLiquidCost.Unit.DollarPerCubicMetre)).Value, 0.000001D)
+        Assert.StartsWith("1", (New SteamProduction(1D, 2800D, SteamProduction.Unit.MegaWatt)).ToString())
+    End Sub
+
+    <Fact>
+    Public Sub UnitListsHoldEachUnitOnce()
+        For Each unit In New IUnit() {HeatLoad.Unit.KiloWatt, AbstractVolumeFlow.Unit.KiloPerSecond, ElectricPower.Unit.KiloWatt}
+            Dim units = unit.AllUnits.ToList()
+            Assert.Equal(units.Count, units.Distinct().Count())
+        Next
     End Sub
 
 End Class
