@@ -25,6 +25,9 @@ namespace Northwoods.GoXam
 
         public static string LicenseKey { get; set; }
 
+        /// <summary>
+        /// Raised for a link the user draws; this stand-in offers no drawing, so it never is.
+        /// </summary>
         public event EventHandler<DiagramEventArgs> LinkDrawn;
         public event EventHandler<DiagramEventArgs> InitialLayoutCompleted;
 
@@ -69,14 +72,6 @@ namespace Northwoods.GoXam
             if (oldTool != null && oldTool.Diagram == this) oldTool.Diagram = null;
             if (newTool != null) newTool.Diagram = this;
             return newTool;
-        }
-
-        /// <summary>
-        /// Raised for a link the user draws; this stand-in offers no drawing.
-        /// </summary>
-        protected virtual void OnLinkDrawn(DiagramEventArgs e)
-        {
-            LinkDrawn?.Invoke(this, e);
         }
 
         /// <summary>

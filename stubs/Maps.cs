@@ -58,11 +58,6 @@ namespace Microsoft.Maps.MapControl.WPF
             ViewChangeOnFrame?.Invoke(this, new MapEventArgs());
         }
 
-        protected virtual void OnLoadingError(LoadingErrorEventArgs e)
-        {
-            LoadingError?.Invoke(this, e);
-        }
-
         protected override int VisualChildrenCount => 1;
 
         protected override Visual GetVisualChild(int index) => _Host;

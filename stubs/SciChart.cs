@@ -13,11 +13,11 @@ namespace SciChart.Charting.Visuals
     /// </summary>
     public class SciChartSurface : Control
     {
-        public static string RuntimeLicenseKey { get; private set; }
-
+        /// <summary>
+        /// The stand-in checks no key: the key is not kept.
+        /// </summary>
         public static void SetRuntimeLicenseKey(string key)
         {
-            RuntimeLicenseKey = key;
         }
     }
 

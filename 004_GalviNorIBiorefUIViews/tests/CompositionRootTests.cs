@@ -42,9 +42,13 @@ namespace GalviNor.IBioref.UI.Tests
             try
             {
                 new MainWindowFactory();
+                var dataAccessBefore = DefaultValuesService.DataAccessService;
+                var metricsBefore = LCAMetricsService.Instance;
                 Settings.Default.DatabaseFullPath = databasePath;
                 PostInstallationInitializer.Refresh();
 
+                Assert.NotSame(dataAccessBefore, DefaultValuesService.DataAccessService);
+                Assert.NotSame(metricsBefore, LCAMetricsService.Instance);
                 Assert.Equal(3, DefaultValuesService.DataAccessService.RepositoryFactory.CreateCountryRepository().Single().Zoom);
                 Assert.Equal(3, LCAMetricsService.Instance.DataAccessService.RepositoryFactory.CreateCountryRepository().Single().Zoom);
             }

@@ -33,8 +33,9 @@ namespace GalviNor.IBioref.ClientModel.DataAccess
             _MainWindowViewModel.PropertyChanged -= HandleMainWindowPropertyChanged;
             AppDomain.CurrentDomain.ProcessExit -= HandleProcessExit;
 
-            // After a crash the copy stays, so the next start can restore it.
-            if (isNormalExit)
+            // After a crash the copy stays, so the next start can restore it. Before any document
+            // the application folder may not exist, and File.Delete throws for a missing folder.
+            if (isNormalExit && File.Exists(ApplicationFolder.BackupFilePath))
             {
                 File.Delete(ApplicationFolder.BackupFilePath);
             }
