@@ -180,11 +180,9 @@ namespace GalviNor.Common.Presentation
 
             base.HandleSerieCollectionChanged(sender, e);
 
-            // The base handler stores an added row as shown; store it in the base unit instead.
-            if (e.Action == NotifyCollectionChangedAction.Add && e.NewItems?.Count == 1 && ((NullableDoubleItem)e.NewItems[0]).Value is double shown)
-            {
-                _ConcreteSerieDouble.Serie[_ConcreteSerieDouble.Serie.Count - 1] = UnitsConverter.Convert(shown, CurrentUnit, _BasedUnit);
-            }
+            // The base handler mirrors the shown values (a removed row is looked up as shown);
+            // store them in the base unit instead.
+            HandleSerieItemChanged(sender, null);
         }
 
         /// <summary>

@@ -51,9 +51,14 @@ namespace GalviNor.Common
             return Scale(Multiplicator, _Exponent);
         }
 
+        /// <summary>
+        /// A caller that rounds the multiplicator may carry it up to 10 (9.99999 to 4 digits):
+        /// it is written 1E(exponent + 1), so the multiplicator stays in [1, 10).
+        /// </summary>
         public override string ToString()
         {
-            return Multiplicator.ToString(CultureInfo.InvariantCulture) + "E" + _Exponent.ToString(CultureInfo.InvariantCulture);
+            var carry = Math.Abs(Multiplicator) >= 10 ? 1 : 0;
+            return Scale(Multiplicator, -carry).ToString(CultureInfo.InvariantCulture) + "E" + (_Exponent + carry).ToString(CultureInfo.InvariantCulture);
         }
         #endregion Public methods
 
