@@ -3,9 +3,11 @@ Imports System.IO
 Imports System.Xml.Serialization
 Imports GalviNor.Common.Units.Setting
 
+' The language is process-wide and tests of both classes read symbols, so no two tests run at once.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
-''' One test per job the library offers. The language is process-wide, so every test that reads a
-''' symbol from the string tables sits in this one class, whose tests run one after another.
+''' One test per job the library offers.
 ''' </summary>
 Public Class JobTests
 
