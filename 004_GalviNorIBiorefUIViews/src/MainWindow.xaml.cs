@@ -25,6 +25,15 @@ namespace GalviNor.IBioref.UI.Views
         }
 
         private ICommand _ChangeDatabaseCommand;
+        private ICommand _OpenCommand;
+        private ICommand _SaveAsCommand;
+        private ICommand _LocationCommand;
+        private ICommand _AboutCommand;
+
+        /// <summary>
+        /// Built at the first opening and shown again at the next ones, with its selection.
+        /// </summary>
+        private LocationSelectionViewModel _LocationSelectionViewModel;
 
         /// <summary>
         /// This starts from the saved user setting, so a path changed in an earlier session is
@@ -57,6 +66,26 @@ namespace GalviNor.IBioref.UI.Views
             get { return _ChangeDatabaseCommand ?? (_ChangeDatabaseCommand = new RelayCommand(ChangeDatabase)); }
         }
 
+        public ICommand OpenCommand
+        {
+            get { return _OpenCommand ?? (_OpenCommand = new RelayCommand(Open)); }
+        }
+
+        public ICommand SaveAsCommand
+        {
+            get { return _SaveAsCommand ?? (_SaveAsCommand = new RelayCommand(SaveAs)); }
+        }
+
+        public ICommand LocationCommand
+        {
+            get { return _LocationCommand ?? (_LocationCommand = new RelayCommand(ShowLocationSelection)); }
+        }
+
+        public ICommand AboutCommand
+        {
+            get { return _AboutCommand ?? (_AboutCommand = new RelayCommand(ShowAbout)); }
+        }
+
         public MainWindow()
         {
             // Display the Splash Screen for certain time
@@ -68,6 +97,7 @@ namespace GalviNor.IBioref.UI.Views
 
             // Initialize the MainWindow
             InitializeComponent();
+            DataContextChanged += (sender, e) => ((MainWindowViewModel)e.NewValue).PropertyChanged += HandleViewModelPropertyChanged;
         }
 
         /// <summary>
@@ -81,7 +111,56 @@ namespace GalviNor.IBioref.UI.Views
                 DatabaseFullPath = openFileDialog.FileName;
         }
 
+        /// <summary>
+        /// Cancelling opens nothing. A file that cannot be read throws to the program's unhandled
+        /// error handling.
+        /// </summary>
+        private void Open()
+        {
+            var path = ((DialogView)new DialogService().GetDialogView()).ShowOpenFileDialog();
+            if (path != "")
+                ((MainWindowViewModel)DataContext).Menu.OpenPath(path);
+        }
+
+        /// <summary>
+        /// With no document open there is nothing to save. The dialog opens in the document's
+        /// folder; cancelling saves nothing.
+        /// </summary>
+        private void SaveAs()
+        {
+            var viewModel = (MainWindowViewModel)DataContext;
+            if (viewModel.CurrentDocument == null)
+                return;
+
+            var path = ((DialogView)new DialogService().GetDialogView()).ShowSaveFileDialog(viewModel.Menu.CurrentPath);
+            if (path != "")
+                viewModel.Menu.SavePath(path);
+        }
+
+        private void ShowLocationSelection()
+        {
+            if (_LocationSelectionViewModel == null)
+                _LocationSelectionViewModel = FactoriesResolver.ResolveViewModelFactory().CreateLocationSelectionViewModel();
+
+            new DialogService().GetDialogView().ShowDialog(_LocationSelectionViewModel, "Location");
+        }
+
+        private void ShowAbout()
+        {
+            new DialogService().GetDialogView().ShowDialog(new AboutViewModel(), "About");
+        }
+
         #region Events
+
+        /// <summary>
+        /// Each document that becomes current, from the command line, the restore or Open, is
+        /// shown in a new site.
+        /// </summary>
+        void HandleViewModelPropertyChanged(object sender, PropertyChangedEventArgs e)
+        {
+            if (e.PropertyName == nameof(MainWindowViewModel.CurrentDocument))
+                SiteContent.Content = ((MainWindowViewModel)sender).CurrentDocument == null ? null : FactoriesResolver.ResolveViewModelFactory().CreateFlowsheetSiteViewModel();
+        }
 
         void HandleMainWindowClosed(object sender, EventArgs e)
         {

@@ -2,7 +2,9 @@ using System;
 using System.ComponentModel;
 using System.IO;
 using System.Linq;
+using System.Text;
 using System.Xml.Linq;
+using GalviNor.IBioref.ClientModel.DataAccess;
 using GalviNor.IBioref.ClientModel.Utilities.Services;
 using GalviNor.IBioref.CultureManagement;
 using GalviNor.IBioref.Domain.Utilities.Services;
@@ -46,6 +48,64 @@ namespace GalviNor.IBioref.UI.Tests
             }
 
             Assert.Equal("Mill", viewModel.CurrentDocument.Root.Element("Name").Value);
+        }
+
+        [Fact]
+        public void SaveAsThenOpen_GivesBackTheSameDocumentWithTheProgramsVersion()
+        {
+            var programVersion = typeof(MenuViewModel).Assembly.GetName().Version.ToString();
+            var oldPath = WriteTemporaryFile("<Site><Version>0.1</Version><Name>Mill</Name></Site>");
+            var savedPath = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".brf");
+            var viewModel = new MainWindowViewModel(_DialogService, new ApplicationFileLogger());
+            var reopened = new MainWindowViewModel(_DialogService, new ApplicationFileLogger());
+
+            try
+            {
+                viewModel.Menu.OpenPath(oldPath);
+                viewModel.Menu.SavePath(savedPath);
+                reopened.Menu.OpenPath(savedPath);
+            }
+            finally
+            {
+                File.Delete(oldPath);
+                File.Delete(savedPath);
+            }
+
+            Assert.True(XNode.DeepEquals(viewModel.CurrentDocument, reopened.CurrentDocument));
+            Assert.Equal(programVersion, reopened.CurrentDocument.Root.Element("Version").Value);
+            Assert.Equal(savedPath, reopened.Menu.CurrentPath);
+        }
+
+        [Fact]
+        public void AnUpgradedDocument_SavedAndReopened_IsNotChangedASecondTime()
+        {
+            var programVersion = typeof(MenuViewModel).Assembly.GetName().Version.ToString();
+            var changes = "0.5,,AddProperty,Site,Capacity,10,false";
+            var oldPath = WriteTemporaryFile("<Site><Version>0.1</Version><Name>Mill</Name></Site>");
+            var savedPath = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".brf");
+            var viewModel = new MainWindowViewModel(_DialogService, new ApplicationFileLogger());
+            XDocument reopened;
+
+            try
+            {
+                viewModel.CurrentDocument = new FileCompatibilityService().Convert(oldPath, new MemoryStream(Encoding.UTF8.GetBytes(changes)), programVersion);
+                viewModel.Menu.SavePath(savedPath);
+                reopened = new FileCompatibilityService().Convert(savedPath, new MemoryStream(Encoding.UTF8.GetBytes(changes)), programVersion);
+            }
+            finally
+            {
+                File.Delete(oldPath);
+                File.Delete(savedPath);
+            }
+
+            Assert.Equal("10", reopened.Root.Elements("Capacity").Single().Value);
+        }
+
+        private static string WriteTemporaryFile(string content)
+        {
+            var path = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".brf");
+            File.WriteAllText(path, content);
+            return path;
         }
 
         [Theory]

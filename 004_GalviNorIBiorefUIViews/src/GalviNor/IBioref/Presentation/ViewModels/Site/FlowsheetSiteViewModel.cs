@@ -17,6 +17,11 @@ namespace GalviNor.IBioref.Presentation.ViewModels.Site
         /// </summary>
         public IEditorTreeViewItem CurrentEditor { get; set; }
 
+        /// <summary>
+        /// The site's flowsheet diagram.
+        /// </summary>
+        public FlowSheetViewModel FlowSheet { get; } = new FlowSheetViewModel();
+
         public HyperlinkRedirection HyperlinkRedirection
         {
             get => _HyperlinkRedirection;

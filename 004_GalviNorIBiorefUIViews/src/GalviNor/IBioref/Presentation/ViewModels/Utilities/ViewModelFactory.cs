@@ -1,3 +1,6 @@
+using GalviNor.IBioref.ClientModel.DataAccess;
+using GalviNor.IBioref.Presentation.ViewModels.Site;
+
 namespace GalviNor.IBioref.Presentation.ViewModels.Utilities
 {
     /// <summary>
@@ -5,9 +8,26 @@ namespace GalviNor.IBioref.Presentation.ViewModels.Utilities
     /// </summary>
     public class ViewModelFactory : IViewModelFactory
     {
+        private readonly IDataAccessService _DataAccessService;
+
+        public ViewModelFactory(IDataAccessService dataAccessService)
+        {
+            _DataAccessService = dataAccessService;
+        }
+
         public IToolboxMenuViewModel CreateTypeMenuViewModel()
         {
             return new TypeMenuViewModel();
+        }
+
+        public LocationSelectionViewModel CreateLocationSelectionViewModel()
+        {
+            return new LocationSelectionViewModel(_DataAccessService);
+        }
+
+        public FlowsheetSiteViewModel CreateFlowsheetSiteViewModel()
+        {
+            return new FlowsheetSiteViewModel();
         }
     }
 }
