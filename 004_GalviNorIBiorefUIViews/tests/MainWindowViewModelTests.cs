@@ -35,8 +35,7 @@ namespace GalviNor.IBioref.UI.Tests
         public void OpenPath_MakesTheSavedFileTheCurrentDocument()
         {
             var viewModel = new MainWindowViewModel(_DialogService, new ApplicationFileLogger());
-            var path = Path.Combine(Path.GetTempPath(), Guid.NewGuid() + ".brf");
-            File.WriteAllText(path, "<Site><Version>1.0</Version><Name>Mill</Name></Site>");
+            var path = WriteTemporaryFile("<Site><Version>1.0</Version><Name>Mill</Name></Site>");
 
             try
             {
