@@ -31,7 +31,8 @@ namespace GalviNor.IBioref.UI.Views
         private ICommand _AboutCommand;
 
         /// <summary>
-        /// Built at the first opening and shown again at the next ones, with its selection.
+        /// Built at the first opening and shown again at the next ones, with its selection. A change
+        /// of database drops it, so the next opening lists the countries of the new database.
         /// </summary>
         private LocationSelectionViewModel _LocationSelectionViewModel;
 
@@ -56,6 +57,7 @@ namespace GalviNor.IBioref.UI.Views
                 Settings.Default.DatabaseFullPath = DatabaseFullPath;
                 Settings.Default.Save();
                 PostInstallationInitializer.Refresh();
+                _LocationSelectionViewModel = null;
             }
         }
 
