@@ -240,13 +240,15 @@ namespace GalviNor.Common.Presentation
                 // Example: range 2–5, setting Lower to 8 gives 5–8.
                 if (!_skipMinMaxRangeOrder && !IsNaN(Upper) && Comparer<TType>.Default.Compare(value, _ConcreteRangeDouble.Upper) > 0)
                 {
-                    // The swap path raises no named-property event with old and new values, only
-                    // the Lower and Upper notifications.
+                    // The swap path raises the Lower and Upper notifications and the named-property
+                    // event with old and new values.
                     _ConcreteRangeDouble.Lower = _ConcreteRangeDouble.Upper;
                     _ConcreteRangeDouble.Upper = value;
 
                     RaisePropertyChanged(() => this.Upper);
                     RaisePropertyChanged(() => this.Lower);
+
+                    RaisePropertyChanged(PropertyName, oldValue, _ConcreteRangeDouble);
                 }
                 else
                 {
@@ -285,6 +287,8 @@ namespace GalviNor.Common.Presentation
 
                     RaisePropertyChanged(() => this.Upper);
                     RaisePropertyChanged(() => this.Lower);
+
+                    RaisePropertyChanged(PropertyName, oldValue, _ConcreteRangeDouble);
                 }
                 else
                 {
