@@ -56,12 +56,18 @@ public static class ChartDataGridManager {
                     if (columnHeader == ResourceManagerService.GetResourceString("Property", "CostItemInputSelection_Percentage")) {
                         // Percentage values are parsed with the invariant culture and scaled to a
                         // fraction, so "25" becomes 0.25.
-                        value = float.Parse(value.ToString(), System.Globalization.CultureInfo.InvariantCulture.NumberFormat) / 100;
+                        value = float.Parse(System.Convert.ToString(value, System.Globalization.CultureInfo.InvariantCulture), System.Globalization.CultureInfo.InvariantCulture.NumberFormat) / 100;
                     }
 
                     rows[property].Add(value.ToString());
+                } else {
+                    rows[property].Add("");
                 }
             }
+        }
+
+        if (rows.Count == 0) {
+            return;
         }
 
         // Convert the headers and cell values into a string in CSV format
