@@ -41,7 +41,7 @@ namespace GalviNor.IBioref.UI.Controls.ColorPicker
         /// </summary>
         private bool m_withinChange;
         /// <summary>
-        /// Set once in OnApplyTemplate. Only the SelectedColor handler checks it.
+        /// Set once in OnApplyTemplate. The SelectedColor handler and UpdateControlColors check it.
         /// </summary>
         private bool m_templateApplied;
 
@@ -345,43 +345,51 @@ namespace GalviNor.IBioref.UI.Controls.ColorPicker
                 return;
             }
             m_withinChange = true;
-
-            // Both values must be non-null, otherwise nothing changes.
-            if (e.NewValue != null && e.OldValue != null)
+            try
             {
-                // In the 8-digit form alpha comes first, so "80FF0000" is half-transparent red.
-                // The short form "F00" is red. Letters may be either case.
-                Color color;
-
-                // Get the Hex value
-                string beginning = e.NewValue as string;
-                string previousValue = e.OldValue as string;
-                // Every '#' is removed before the check, not only a leading one.
-                string withoutHash = beginning.Replace("#", "");
-                string previousValueWithoutHash = previousValue.Replace("#", "");
-
-                // There can be 3 (Short Version), 6 (Without Alpha) or 8 Characters (With Alpha)
-                // If there are, then we get a good Color
-                if ((withoutHash.Length == 8 || withoutHash.Length == 6 || withoutHash.Length == 3) 
-                    && withoutHash.Substring(0).All(c => "ABCDEF0123456789".IndexOf(Char.ToUpper(c)) != -1))
+                // Both values must be non-null, otherwise nothing changes.
+                if (e.NewValue != null && e.OldValue != null)
                 {
-                    // Set RGB datas to the new Color
-                    color = (Color)ColorConverter.ConvertFromString("#" + withoutHash);
-                }
-                else
-                {
-                    // Invalid text falls back to the previous text. If that text came from
-                    // UpdateColorCode it has six digits, so the fallback color has alpha 255.
-                    color = (Color)ColorConverter.ConvertFromString("#" + previousValueWithoutHash);
-                }
+                    // In the 8-digit form alpha comes first, so "80FF0000" is half-transparent red.
+                    // The short form "F00" is red. Letters may be either case.
+                    Color color;
 
-                UpdateSelectedColor(color);
-                UpdateControlColors(color);
-                // The field is rewritten as six uppercase digits. So "#f00" reads back as
-                // "FF0000", invalid text is replaced, and alpha is never shown.
-                UpdateColorCode(color);
+                    // Get the Hex value
+                    string beginning = e.NewValue as string;
+                    string previousValue = e.OldValue as string;
+                    // Every '#' is removed before the check, not only a leading one.
+                    string withoutHash = beginning.Replace("#", "");
+                    string previousValueWithoutHash = previousValue.Replace("#", "");
+
+                    // There can be 3 (Short Version), 6 (Without Alpha) or 8 Characters (With Alpha)
+                    // If there are, then we get a good Color
+                    if ((withoutHash.Length == 8 || withoutHash.Length == 6 || withoutHash.Length == 3) 
+                        && withoutHash.Substring(0).All(c => "ABCDEF0123456789".IndexOf(Char.ToUpper(c)) != -1))
+                    {
+                        // Set RGB datas to the new Color
+                        color = (Color)ColorConverter.ConvertFromString("#" + withoutHash);
+                    }
+                    else
+                    {
+                        // Invalid text falls back to the previous text, or to SelectedColor while the
+                        // previous text is the empty default. If that text came from UpdateColorCode it
+                        // has six digits, so the fallback color has alpha 255.
+                        color = previousValueWithoutHash.Length == 0
+                            ? SelectedColor
+                            : (Color)ColorConverter.ConvertFromString("#" + previousValueWithoutHash);
+                    }
+
+                    UpdateSelectedColor(color);
+                    UpdateControlColors(color);
+                    // The field is rewritten as six uppercase digits. So "#f00" reads back as
+                    // "FF0000", invalid text is replaced, and alpha is never shown.
+                    UpdateColorCode(color);
+                }
             }
-            m_withinChange = false;
+            finally
+            {
+                m_withinChange = false;
+            }
         }
 
         /// <summary>
@@ -517,6 +525,11 @@ namespace GalviNor.IBioref.UI.Controls.ColorPicker
 
         private void UpdateControlColors(Color newColor)
         {
+            // The template parts do not exist yet; OnApplyTemplate pushes the color later
+            if (!m_templateApplied)
+            {
+                return;
+            }
             UpdateSpectrumColor(newColor);
             UpdateHsvControlColor(newColor);
         }
