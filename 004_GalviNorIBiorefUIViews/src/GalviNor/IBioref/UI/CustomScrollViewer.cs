@@ -1,6 +1,7 @@
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
+using System.Windows.Media;
 
 namespace GalviNor.IBioref.UI
 {
@@ -59,7 +60,11 @@ namespace GalviNor.IBioref.UI
             var eventArg = new MouseWheelEventArgs(e.MouseDevice, e.Timestamp, e.Delta);
             eventArg.RoutedEvent = MouseWheelEvent;
             eventArg.Source = sender;
-            (((Control)sender).Parent as UIElement).RaiseEvent(eventArg);
+            var parent = ((Control)sender).Parent as UIElement ?? VisualTreeHelper.GetParent((Control)sender) as UIElement;
+            if (parent != null)
+            {
+                parent.RaiseEvent(eventArg);
+            }
         } 
         #endregion        
        

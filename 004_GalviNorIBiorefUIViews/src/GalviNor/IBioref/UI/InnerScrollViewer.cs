@@ -1,6 +1,7 @@
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
+using System.Windows.Media;
 
 namespace GalviNor.IBioref.UI
 {
@@ -33,7 +34,7 @@ namespace GalviNor.IBioref.UI
                         RoutedEvent = MouseWheelEvent,
                         Source = sender
                     };
-                    (((Control)sender).Parent as UIElement)?.RaiseEvent(args);
+                    (((Control)sender).Parent as UIElement ?? VisualTreeHelper.GetParent((Control)sender) as UIElement)?.RaiseEvent(args);
                 }
             }
         }
