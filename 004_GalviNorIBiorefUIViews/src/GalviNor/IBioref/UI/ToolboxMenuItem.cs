@@ -25,11 +25,23 @@ namespace GalviNor.IBioref.UI
         public static readonly DependencyProperty NodeTypeProperty =
             DependencyProperty.Register("NodeType", typeof(Type), typeof(ToolboxMenuItem), new FrameworkPropertyMetadata(null, OnSelectedNodeTypeChanged));
 
-        public string Label { get; set; }
+        public string Label
+        {
+            get { return (string)GetValue(LabelProperty); }
+            set { SetValue(LabelProperty, value); }
+        }
 
-        public Brush NodeIcon { get; set; }
+        public Brush NodeIcon
+        {
+            get { return (Brush)GetValue(NodeIconProperty); }
+            set { SetValue(NodeIconProperty, value); }
+        }
 
-        public Type NodeType { get; set; }
+        public Type NodeType
+        {
+            get { return (Type)GetValue(NodeTypeProperty); }
+            set { SetValue(NodeTypeProperty, value); }
+        }
 
         private static void OnSelectedNodeTypeChanged(DependencyObject d, DependencyPropertyChangedEventArgs e)
         {
@@ -45,8 +57,11 @@ namespace GalviNor.IBioref.UI
 
             if (invoker?.DataContext is IBiopathwayMenuViewModel biopathwayMenu)
             {
-                // The domain object type is looked up from the new value's string form.
-                biopathwayMenu.BiopathwayViewModel.ObjectType = DomainObjectTypeExtension.GetCorrespondingDomainObjectType(e.NewValue.ToString());
+                // The domain object type is looked up from the new value's string form; a cleared
+                // value gives None.
+                biopathwayMenu.BiopathwayViewModel.ObjectType = e.NewValue == null
+                    ? DomainObjectType.None
+                    : DomainObjectTypeExtension.GetCorrespondingDomainObjectType(e.NewValue.ToString());
             }
         }
     }
