@@ -401,7 +401,7 @@ namespace GalviNor.IBioref.UI
 
         private static string GetContent(CheckBox checkBox)
         {
-            if (checkBox?.Content is null)
+            if (checkBox is null)
             {
                 return string.Empty;
             }
@@ -412,7 +412,7 @@ namespace GalviNor.IBioref.UI
                 return checkBox.Content.ToString();
             }
 
-            // Reached only when the content text is empty; an unset IsChecked counts as "False".
+            // Reached only when there is no content or its text is empty; an unset IsChecked counts as "False".
             return (checkBox.IsChecked.HasValue && checkBox.IsChecked.Value).ToString();
         }
 
