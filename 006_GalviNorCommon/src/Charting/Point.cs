@@ -104,10 +104,12 @@ namespace GalviNor.Common.Charting
 
         public void Deserialize(XElement info, string version)
         {
-            // A missing XNumerical or Y element throws, while a missing XCategory gives null. The
-            // version argument is not used.
+            // A missing XNumerical or Y element throws, while a missing XCategory, or the empty
+            // <XCategory /> that Serialize writes for a null one, gives null. The version argument
+            // is not used.
             XNumerical = (double)info.Element(XNumericalPropertyName);
-            XCategory = (string)info.Element(XCategoryPropertyName);
+            XElement category = info.Element(XCategoryPropertyName);
+            XCategory = category == null || category.IsEmpty ? null : category.Value;
             Y = (double)info.Element(YPropertyName);
         }
         #endregion Public methods
