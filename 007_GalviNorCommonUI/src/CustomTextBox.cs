@@ -1,3 +1,4 @@
+using System.Globalization;
 using System.Windows;
 using System.Windows.Controls;
 using System.Windows.Input;
@@ -49,9 +50,10 @@ public class CustomTextBox : TextBox
 
     /// <summary>
     /// Accepts either '.' or ',' as the decimal separator. Text that parses to a nonzero number
-    /// under the current culture is returned as is. Zero or failed text is retried with the
-    /// separators swapped. The text "NaN" counts as zero, and 0 is returned when neither attempt
-    /// parses.
+    /// under the current culture, without group separators, is returned as is; text that does not
+    /// parse there is read in the invariant culture, where ',' groups thousands as in "1,234.5".
+    /// Zero or failed text is retried with the separators swapped. The text "NaN" counts as zero,
+    /// and 0 is returned when no attempt parses.
     /// </summary>
     protected double ParseDoubleFromUi(string textFromUi)
     {
@@ -60,7 +62,10 @@ public class CustomTextBox : TextBox
             textFromUi = "0.0";
         }
 
-        double.TryParse(textFromUi, out var value);
+        if (!double.TryParse(textFromUi, NumberStyles.Float, CultureInfo.CurrentCulture, out var value))
+        {
+            double.TryParse(textFromUi, NumberStyles.Float | NumberStyles.AllowThousands, CultureInfo.InvariantCulture, out value);
+        }
         if (value != 0d)
         {
             return value;
