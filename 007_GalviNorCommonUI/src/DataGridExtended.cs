@@ -48,8 +48,8 @@ public class DataGridExtended : DataGrid
     /// <summary>
     /// Separators are counted from row 0 and column 0, not from the selection's top-left corner.
     /// For example, a single selected cell at row 2, column 1 copies as "\n\n\tvalue". Values are
-    /// read by grid item index and DisplayIndex, so this relies on Items matching Table.Rows order
-    /// and display order matching column order.
+    /// read from each cell's row item by DisplayIndex, so this relies on display order matching
+    /// column order.
     /// </summary>
     private string DataGridSelectionText(DataGrid dataGrid, DataTable datas, List<DataGridCellInfo> selectedCells, string fieldSeparator, string rowSeparator)
     {
@@ -81,7 +81,7 @@ public class DataGridExtended : DataGrid
 
             selectedCellColumindexPrec = selectedCellColumindexCurrent;
 
-            var data = datas.Rows[selectedCellRowindexCurrent][selectedCellColumindexCurrent];
+            var data = ((DataRowView)selectedCell.Item)[selectedCellColumindexCurrent];
 
             tableSelection += data.ToString();
         }
@@ -134,8 +134,8 @@ public class DataGridExtended : DataGrid
             // This works only because sortedOnRows is ordered by row.
             for (var j = listCells.Count; j< sortedOnRows.Count; j++)
             {
-                //index de la row correspondant a la i-ème row sélectionnée
-                if (FindSelectedRowIndex(dataGrid, sortedOnRows[j]) == i)
+                //index de la row correspondant a la première cellule non encore placée
+                if (FindSelectedRowIndex(dataGrid, sortedOnRows[j]) == FindSelectedRowIndex(dataGrid, sortedOnRows[listCells.Count]))
                 {
                     cellsOnRow.Add(sortedOnRows[j]);
                 }
@@ -240,8 +240,8 @@ public class DataGridExtended : DataGrid
     }
 
     /// <summary>
-    /// Pasting starts at the first selected cell's row and display column. Lines go to consecutive
-    /// rows, and rows past the table's end are appended. Cells past the last column are dropped.
+    /// Pasting starts at the first selected cell's row and display column. Lines go to the rows shown
+    /// below it, and lines past the last shown row are appended. Cells past the last column are dropped.
     /// Values are stored as doubles parsed in the current culture, with unparsable text stored as
     /// 0. Only when the flag is set and pasting starts at column 0 is the first cell kept as a
     /// string.
@@ -300,8 +300,8 @@ public class DataGridExtended : DataGrid
             {
                 // Only the first clipboard line takes this path, because newRow is cleared. The
                 // pending values are copied into a real row, nulls become 0, and the row is added.
-                // CancelEdit then drops the grid's pending row. Writes below assume the added row
-                // sits at index selectedRow.
+                // CancelEdit then drops the grid's pending row. Writes below go to the added row
+                // directly.
                 var row = table.NewRow();
 
                 for (var jj = 0; jj < table.Columns.Count; jj++)
@@ -328,18 +328,18 @@ public class DataGridExtended : DataGrid
                         && selectedColumn == 0
                         && j == 0)
                     {
-                        table.Rows[selectedRow + i][selectedColumn + j] = splittedCells[j];
+                        row[selectedColumn + j] = splittedCells[j];
                     }
                     else
                     {
                         // A failed parse leaves value at 0, so non-numeric text pastes as 0.
                         double.TryParse(splittedCells[j], out var value);
 
-                        table.Rows[selectedRow + i][selectedColumn + j] = value;
+                        row[selectedColumn + j] = value;
                     }
                 }
             }
-            else if ((selectedRow + i) < table.Rows.Count)
+            else if ((selectedRow + i) < dataGrid.Items.Count && dataGrid.Items[selectedRow + i] is DataRowView targetView)
             {
                 for (var j = 0; j < splittedCells.Length; j++)
                 {
@@ -352,13 +352,13 @@ public class DataGridExtended : DataGrid
                         && selectedColumn == 0
                         && j == 0)
                     {
-                        table.Rows[selectedRow + i][selectedColumn + j] = splittedCells[j];
+                        targetView.Row[selectedColumn + j] = splittedCells[j];
                     }
                     else
                     {
                         double.TryParse(splittedCells[j], out var value);
 
-                        table.Rows[selectedRow + i][selectedColumn + j] = value;
+                        targetView.Row[selectedColumn + j] = value;
                     }
                 }
             }
@@ -428,7 +428,7 @@ public class DataGridExtended : DataGrid
         }
 
         // Get first position
-        var selectedRow = FindSelectedRowIndex(dataGrid, currentCell);
+        var selectedRow = currentCell.Item is IPastable item ? currentValues.IndexOf(item) : FindSelectedRowIndex(dataGrid, currentCell);
 
         // If selected row is a builtin row or the selected row does not exist
         if (selectedRow == -1)
@@ -473,7 +473,7 @@ public class DataGridExtended : DataGrid
     {
         base.OnPreviewKeyDown(e);
 
-        if (e.Key == Key.Delete)
+        if (e.Key == Key.Delete && e.OriginalSource is not TextBox)
         {
             DeleteSelectedRows();
         }
