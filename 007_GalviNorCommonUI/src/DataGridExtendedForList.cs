@@ -4,6 +4,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Windows;
 using System.Windows.Controls;
+using System.Windows.Data;
 using System.Windows.Input;
 
 namespace GalviNor.Common.UI;
@@ -79,19 +80,23 @@ public class DataGridExtendedForList : DataGrid
     }
 
     /// <summary>
-    /// Returns -1 when the item is not among Items.
+    /// Returns -1 when the item is not among ItemsSource; the new-item row counts as the place
+    /// after the last item.
     /// </summary>
     private static int FindSelectedRowIndex(DataGrid datagrid, DataGridCellInfo selectedCell)
     {
-        for (int i = 0; i < datagrid.Items.Count; i++)
+        var i = 0;
+        foreach (var item in datagrid.ItemsSource)
         {
-            if (datagrid.Items[i] == selectedCell.Item)
+            if (item == selectedCell.Item)
             {
                 return i;
             }
+
+            i++;
         }
 
-        return -1;
+        return selectedCell.Item == CollectionView.NewItemPlaceholder ? i : -1;
     }
 
     /// <param name="currentValues">
@@ -194,7 +199,10 @@ public class DataGridExtendedForList : DataGrid
     {
         base.OnCellEditEnding(e);
 
-        _IsEditing = false;
+        if (!e.Cancel)
+        {
+            _IsEditing = false;
+        }
     }
 
     protected override void OnPreviewKeyDown(KeyEventArgs e)
@@ -208,7 +216,8 @@ public class DataGridExtendedForList : DataGrid
 
         // Control is tested as a flag, so Ctrl+Shift+V and other combinations with Ctrl also
         // paste.
-        if (e.Key == Key.V && (Keyboard.Modifiers & ModifierKeys.Control) == ModifierKeys.Control && !_IsEditing)
+        if (e.Key == Key.V && (Keyboard.Modifiers & ModifierKeys.Control) == ModifierKeys.Control && !_IsEditing
+            && SelectedCells.Count > 0)
         {
             PasteCommand();
         }
