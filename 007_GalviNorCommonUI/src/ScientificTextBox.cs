@@ -103,6 +103,8 @@ public class ScientificTextBox : NumberTextBox
 			// Up to 24 fractional digits with invariant culture, so editing starts from the stored
 			// value rather than the rounded display.
 			Text = Value.ToString("0.########################", CultureInfo.InvariantCulture);
+			if (Value != 0 && double.Parse(Text, CultureInfo.InvariantCulture) == 0)
+				Text = Value.ToString("R", CultureInfo.InvariantCulture);
 		}
 	}
 
