@@ -29,7 +29,7 @@ namespace GalviNor.Common.Util
                     throw new DirectoryNotFoundException("filename");
                 }
 
-                if (!Directory.Exists(dir))
+                if (dir.Length > 0 && !Directory.Exists(dir))
                 {
                     throw new DirectoryNotFoundException("filename");
                 }
