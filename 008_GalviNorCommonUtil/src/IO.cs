@@ -57,9 +57,13 @@ namespace GalviNor.Common.Util
             {
                 if (Directory.Exists(subDir))
                 {
-                    // Subdirectories are always deleted after being emptied, whatever
-                    // deleteDirectory says for the top level.
-                    EmptyDirectory(subDir, true, keepFiles);
+                    // Subdirectories are deleted after being emptied unless something remains
+                    // in them, whatever deleteDirectory says for the top level.
+                    EmptyDirectory(subDir, false, keepFiles);
+                    if (!Directory.EnumerateFileSystemEntries(subDir).Any())
+                    {
+                        Directory.Delete(subDir);
+                    }
                 }
             }
 
