@@ -358,8 +358,13 @@ namespace GalviNor.Common.Util
             double scaledValue = value * scale;
             // Floor moves negatives away from zero: RoundDown(-1.25, 1) is -1.3.
             double scaledAndTruncated = Math.Floor(scaledValue);
-            // Binary scaling can land just below an integer; 1.15 * 100 may floor to 114, giving
-            // 1.14.
+            // Binary scaling can land just below an integer; 1.15 * 100 may floor to 114, so the
+            // next integer is kept when it does not exceed the value.
+            if ((scaledAndTruncated + 1) / scale <= value)
+            {
+                scaledAndTruncated++;
+            }
+
             double resultAgain = scaledAndTruncated / scale;
             return resultAgain;
         }
@@ -376,6 +381,11 @@ namespace GalviNor.Common.Util
             double scaledValue = value * scale;
             // Ceiling moves negatives toward zero: RoundUp(-1.25, 1) is -1.2.
             double scaledAndTruncated = Math.Ceiling(scaledValue);
+            if ((scaledAndTruncated - 1) / scale >= value)
+            {
+                scaledAndTruncated--;
+            }
+
             double resultAgain = scaledAndTruncated / scale;
             return resultAgain;
         }
