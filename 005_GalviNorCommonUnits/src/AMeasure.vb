@@ -94,7 +94,11 @@ Public MustInherit Class AMeasure
             Return Me(mobjCurrentUnit)
         End Get
         Set(ByVal value As Decimal)
-            mdecValueBaseUnit = value
+            If value = UnitUtil.NaN OrElse value = UnitUtil.THRESHOLD OrElse mobjCurrentUnit Is Nothing Then
+                mdecValueBaseUnit = value
+            Else
+                mdecValueBaseUnit = mobjCurrentUnit.ToBaseUnit(value)
+            End If
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Value"))
         End Set
     End Property
@@ -321,18 +325,18 @@ Public MustInherit Class AMeasure
 
     ''' <summary>
     ''' Cette fonction retourne : 
-    ''' -1 si currentMeasure.Value &lt; targetMeasure.Value,
-    ''' 0 si currentMeasure.Value = targetMeasure.Value ou targetMeasure is Nothing
-    ''' 1 si currentMeasure.Value &gt; targetMeasure.Value
+    ''' -1 si currentMeasure &lt; targetMeasure (valeurs dans l'unité de base),
+    ''' 0 si currentMeasure = targetMeasure ou targetMeasure is Nothing
+    ''' 1 si currentMeasure &gt; targetMeasure
     ''' </summary>
     Public Function CompareTo(ByVal obj As Object) As Integer Implements IComparable.CompareTo
         Dim targetMeasure As AMeasure = TryCast(obj, AMeasure)
         ' Any argument that is not an AMeasure also returns 0.
         If targetMeasure Is Nothing Then
             Return 0
-        ElseIf Me.Value < targetMeasure.Value Then
+        ElseIf Me.mdecValueBaseUnit < targetMeasure.mdecValueBaseUnit Then
             Return -1
-        ElseIf Me.Value > targetMeasure.Value Then
+        ElseIf Me.mdecValueBaseUnit > targetMeasure.mdecValueBaseUnit Then
             Return 1
         End If
         Return 0

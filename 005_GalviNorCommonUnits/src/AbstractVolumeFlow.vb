@@ -29,11 +29,16 @@ Public MustInherit Class AbstractVolumeFlow : Inherits AMeasure
             Return Me(mobjCurrentUnit)
         End Get
         Set(ByVal Value As Decimal)
-            ' The number is stored as kg/s exactly as given, with no conversion from the
-            ' current unit, while the getter converts into the current unit. Setting and then
-            ' getting returns the same number only while the current unit is kg/s or another
-            ' unit whose factors are all 1.
-            mdecValueBaseUnit = Value
+            ' The number is taken in the current unit and converted to kg/s the way Value(unit)
+            ' reads it back. Markers are stored as they are.
+            Dim u As Unit = CType(mobjCurrentUnit, Unit)
+            If Not UnitUtil.IsValidNumber(Value) Then
+                mdecValueBaseUnit = Value
+            ElseIf u.UsesDensity AndAlso Me.mobjDensity.Value > 0 Then
+                mdecValueBaseUnit = u.ToBaseUnitDensity(Value, Me.mobjDensity)
+            Else
+                mdecValueBaseUnit = u.ToBaseUnit(Value)
+            End If
         End Set
     End Property
 

@@ -17,16 +17,15 @@ Public Class AnnualHeatRate
 
 #Region "Attributes"
     ''' <summary>
-    ''' Reads convert from the base unit into the current unit. The setter writes the number
-    ''' straight into the base-unit field, though, so callers must pass GigaJoulePerYear
-    ''' whatever the current unit is.
+    ''' Reads convert from the base unit into the current unit, and the setter takes the
+    ''' number in the current unit.
     ''' </summary>
     Public Property Value() As Decimal
         Get
             Return Me.Value(mobjCurrentUnit)
         End Get
         Set(ByVal value As Decimal)
-            mdecValueBaseUnit = value
+            UpdateProperties(value, CType(mobjCurrentUnit, AMeasure.Unit))
         End Set
     End Property
 

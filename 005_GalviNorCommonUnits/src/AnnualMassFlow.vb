@@ -16,15 +16,14 @@ Public Class AnnualMassFlow
 
 #Region "Attributes"
     ''' <summary>
-    ''' The setter writes the number straight into the base-unit field without conversion, so
-    ''' callers must pass kilograms per year whatever the current unit is.
+    ''' The setter takes the number in the current unit and stores it in kilograms per year.
     ''' </summary>
     Public Property Value() As Decimal
         Get
             Return Me.Value(mobjCurrentUnit)
         End Get
         Set(ByVal value As Decimal)
-            mdecValueBaseUnit = value
+            UpdateProperties(value, CType(mobjCurrentUnit, AMeasure.Unit))
         End Set
     End Property
 

@@ -395,9 +395,8 @@ Public Class HeatCapacityFlowRate
             Return Me(mobjCurrentUnit)
         End Get
         Set(value As Decimal)
-            ' The setter stores the number as kJ/(h·°C) without converting from the current
-            ' unit. With W/°C current, assigning 36 then reading Value gives 10.
-            mdecValueBaseUnit = value
+            ' The number is taken in the current unit and stored in kJ/(h·°C).
+            UpdateProperties(value, CType(mobjCurrentUnit, AMeasure.Unit))
         End Set
     End Property
     ''' <summary>
