@@ -152,7 +152,7 @@ Public Class AnnualHeatRate
 
         Dim valueDouble As Decimal
         If Double.IsNaN(value) Then
-            valueDouble = Decimal.MaxValue
+            Return Double.NaN
         Else
             valueDouble = CDec(value)
         End If

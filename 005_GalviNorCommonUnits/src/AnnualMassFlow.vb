@@ -146,7 +146,7 @@ Public Class AnnualMassFlow
 
         Dim valueDouble As Decimal
         If Double.IsNaN(value) Then
-            valueDouble = Decimal.MaxValue
+            Return Double.NaN
         Else
             valueDouble = CDec(value)
         End If
