@@ -253,7 +253,7 @@ Public Class DeltaTemperature : Inherits AMeasure
 
             Public Overrides ReadOnly Property MeasurementSystem() As enumMeasurementSystem
                 Get
-                    Return enumMeasurementSystem.Metric
+                    Return enumMeasurementSystem.Imperial
                 End Get
             End Property
 
