@@ -173,10 +173,11 @@ Public Class DryWet : Inherits AMeasure
 
             Public Overrides Function ToBaseUnit(ByVal Value As Decimal) As Decimal
 
-                ' Non-positive input gives 0. Input of 100 or more gives 100, which keeps the
-                ' divisor below from reaching zero at exactly 100.
+                ' Non-positive input gives 0. Input of 100 or more has no finite dry basis and
+                ' gives the no-value marker Decimal.MaxValue, which also keeps the divisor below
+                ' from reaching zero at exactly 100.
                 If (value <= 0D) Then Return 0D
-                If (value >= 100D) Then Return 100D
+                If (value >= 100D) Then Return Decimal.MaxValue
 
                 ' dry = 100 / (100/wet - 1), the inverse of FromBaseUnit. For example, 20 %
                 ' wet gives 100/(5-1) = 25 % dry.
