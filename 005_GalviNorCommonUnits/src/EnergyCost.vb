@@ -93,7 +93,7 @@ Public Class EnergyCost
 
     Public Overrides Function ToString() As String
         ' Density and HHV are shown because per-mass and per-volume readings depend on them.
-        Return Me.Value(Me.mobjCurrentUnit).ToString & " " & Me.mobjCurrentUnit.Symbol & "(@ density: " & Me.mobjDensity.ToString & "HHV:" & Me.mobjHHV.ToString & ")"
+        Return Me.Value(Me.mobjCurrentUnit).ToString & " " & Me.mobjCurrentUnit.Symbol & "(@ density: " & If(Me.mobjDensity Is Nothing, "", Me.mobjDensity.ToString) & "HHV:" & Me.mobjHHV.ToString & ")"
     End Function
 
 #Region " Possible Unit "
@@ -895,7 +895,7 @@ Public Class EnergyCost
                 Else
                     ' A zero density is never used as a divisor. The per-kilogram base value
                     ' is returned instead.
-                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 Then
+                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 OrElse UnitUtil.IsValidNumber(EnergyCost.FromMassCostToBaseUnit(MC, HHV)) = False Then
                         Return EnergyCost.FromMassCostToBaseUnit(MC, HHV)
                     End If
                     Return EnergyCost.FromMassCostToBaseUnit(MC, HHV) / Density(Units.Density.Unit.KiloPerCubicMeter)
@@ -945,7 +945,9 @@ Public Class EnergyCost
                     ' ×1000 ÷ density turns the per-litre result into per-kilogram terms
                     ' before it stands as $/GJ. Example: 0.1 $/l at 25000 kJ/kg gives 4, and 4
                     ' × 1000 ÷ 800 kg/m³ gives 5 $/GJ.
-                    Return EnergyCost.FromMassCostToBaseUnit(MC, HHV) * 1000D / Density(Units.Density.Unit.KiloPerCubicMeter)
+                    Dim decBase As Decimal = EnergyCost.FromMassCostToBaseUnit(MC, HHV)
+                    If UnitUtil.IsValidNumber(decBase) = False OrElse Density(Units.Density.Unit.KiloPerCubicMeter) = 0 Then Return decBase
+                    Return decBase * 1000D / Density(Units.Density.Unit.KiloPerCubicMeter)
                 End If
             End Function
         End Class
@@ -980,13 +982,14 @@ Public Class EnergyCost
             End Function
             Public Overrides Function ToBaseUnit(ByVal Value As Decimal, ByVal HHV As LatentHeat, Optional Density As Density = Nothing) As Decimal
                 Dim MC As New MassCost(Value, MassCost.Unit.DollarPerKilo)
-                If UnitUtil.IsValidNumber(HHV) = False Then Return Decimal.MaxValue
+                If UnitUtil.IsValidNumber(HHV) = False OrElse UnitUtil.IsValidDenominator(HHV, LatentHeat.Unit.KiloJouleKilo) = False Then Return Decimal.MaxValue
                 If Density Is Nothing Then
                     Return EnergyCost.FromMassCostToBaseUnit(MC, HHV)
                 Else
                     ' This reverses FromBaseUnit. The barrel price goes to $/GJ through the
                     ' HHV step, then ×1000 ÷ density gives the per-kilogram basis, and
                     ' ÷158.987 takes out the litres per barrel.
+                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 Then Return EnergyCost.FromMassCostToBaseUnit(MC, HHV)
                     Return EnergyCost.FromMassCostToBaseUnit(MC, HHV) * 1000D / Density(Units.Density.Unit.KiloPerCubicMeter) / 158.987D
                 End If
             End Function
@@ -1026,7 +1029,7 @@ Public Class EnergyCost
                 If Density Is Nothing Then
                     Return EnergyCost.FromMassCostToBaseUnit(MC, hhv)
                 Else
-                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 Then
+                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 OrElse UnitUtil.IsValidNumber(EnergyCost.FromMassCostToBaseUnit(MC, hhv)) = False Then
                         Return EnergyCost.FromMassCostToBaseUnit(MC, hhv)
                     End If
                     ' Per-kilogram ÷ density gives per-m³ terms, and × 35.3147 turns per-ft³
@@ -1072,7 +1075,7 @@ Public Class EnergyCost
                 Else
                     ' As for $/m³, a zero density returns the per-kilogram base value instead
                     ' of dividing.
-                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 Then
+                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 OrElse UnitUtil.IsValidNumber(EnergyCost.FromMassCostToBaseUnit(MC, hhv)) = False Then
                         Return EnergyCost.FromMassCostToBaseUnit(MC, hhv)
                     End If
                     Return EnergyCost.FromMassCostToBaseUnit(MC, hhv) / Density(Units.Density.Unit.KiloPerCubicMeter) * CUBICMETRE_TO_USGALLON
@@ -1113,7 +1116,7 @@ Public Class EnergyCost
                 If Density Is Nothing Then
                     Return EnergyCost.FromMassCostToBaseUnit(MC, hhv)
                 Else
-                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 Then
+                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 OrElse UnitUtil.IsValidNumber(EnergyCost.FromMassCostToBaseUnit(MC, hhv)) = False Then
                         Return EnergyCost.FromMassCostToBaseUnit(MC, hhv)
                     End If
                     Return EnergyCost.FromMassCostToBaseUnit(MC, hhv) / Density(Units.Density.Unit.KiloPerCubicMeter) * CUBICMETRE_TO_IMPGALLON
@@ -1204,7 +1207,7 @@ Public Class EnergyCost
             Return Me.Value(Me.mobjCurrentUnit)
         End Get
         Set(ByVal Value As Decimal)
-            Me.mdecBaseUnitValue = Value
+            Me.UpdateProperties(Value, Me.mobjCurrentUnit)
         End Set
     End Property
 
