@@ -95,7 +95,7 @@ Public Class EthanolMassCost
         Private Const STR_DOLLAR_PER_TON As Integer = 11041
 #End Region
 #Region "Shared Variables"
-        Public Shared BaseUnit As Unit = New mDollarPerMetricton
+        Public Shared BaseUnit As Unit = New mDollarPerKilo
         Public Shared DollarPerKilo As Unit = New mDollarPerKilo
         Public Shared DollarPerPound As Unit = New mDollarPerPound
         Public Shared DollarPerKiloPound As Unit = New mDollarPerKiloPound

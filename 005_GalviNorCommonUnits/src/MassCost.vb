@@ -106,10 +106,10 @@ Public Class MassCost
         Private Shadows Const STR_DOLLAR_PER_THOUSAND_POUND As Integer = 11040
         Private Shadows Const STR_DOLLAR_PER_TON As Integer = 11041
         ''' <summary>
-        ''' This is a separate instance from the DollarPerMetricTon field below, built from the same
+        ''' This is a separate instance from the DollarPerKilo field below, built from the same
         ''' class.
         ''' </summary>
-        Public Shared BaseUnit As Unit = New mDollarPerMetricton
+        Public Shared BaseUnit As Unit = New mDollarPerKilo
 #End Region
 
 #Region "Static "
