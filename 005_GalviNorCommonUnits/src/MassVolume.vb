@@ -26,7 +26,14 @@ Public Class MassVolume : Inherits AMeasure
             Return Me(CType(mobjCurrentUnit, Unit))
         End Get
         Set(value As Decimal)
-            mdecValueBaseUnit = value
+            Dim u As Unit = CType(mobjCurrentUnit, Unit)
+            If Not UnitUtil.IsValidNumber(value) Then
+                mdecValueBaseUnit = value
+            ElseIf u.UsesDensity AndAlso _density.Value > 0 Then
+                mdecValueBaseUnit = u.ToBaseUnitDensity(value, _density)
+            Else
+                mdecValueBaseUnit = u.ToBaseUnit(value)
+            End If
         End Set
     End Property
     ''' <summary>
