@@ -71,10 +71,19 @@ Public Class MassVolumeEnergy
             Return Me.Value(DirectCast(mobjCurrentUnit, MassVolumeEnergy.Unit))
         End Get
         Set(ByVal value As Decimal)
-            ' The number is stored as the base (kilogram) amount without conversion, so
-            ' reading Value afterwards returns it converted into the current unit. Assigning 2
-            ' while the unit is litres and no positive density is set reads back as 2000.
-            Me.mdecValueBaseUnit = value
+            ' The number is taken in the current unit and converted to the base (kilogram)
+            ' amount the same way Value(unit) converts it back, so reading Value afterwards
+            ' returns the number assigned.
+            Dim u As MassVolumeEnergy.Unit = DirectCast(mobjCurrentUnit, MassVolumeEnergy.Unit)
+            If Not UnitUtil.IsValidNumber(value) Then
+                Me.mdecValueBaseUnit = value
+            ElseIf u.UsesDensity AndAlso _density.Value > 0 Then
+                Me.mdecValueBaseUnit = u.ToBaseUnitDensity(value, _density)
+            ElseIf u.UsesEnthalpie AndAlso _enthalpie > 0 Then
+                Me.mdecValueBaseUnit = u.ToBaseUnitEnthalpie(value, _enthalpie)
+            Else
+                Me.mdecValueBaseUnit = u.ToBaseUnit(value)
+            End If
         End Set
     End Property
     ''' <summary>
@@ -157,11 +166,11 @@ Public Class MassVolumeEnergy
 
             Else
 
-                If unit.UsesEnthalpie Then
-                    ' This branch needs a non-zero enthalpie, since it divides by it without
-                    ' the positive test Value(unit) applies. The quotient is computed in
-                    ' Double and narrowed to Decimal, and an infinite Double cannot be
-                    ' narrowed.
+                If unit.UsesEnthalpie AndAlso _enthalpie > 0 Then
+                    ' Like Value(unit), this branch uses the enthalpie only when it is above
+                    ' zero; otherwise the base value stays as MyBase.New set it. The quotient
+                    ' is computed in Double and narrowed to Decimal, and an infinite Double
+                    ' cannot be narrowed.
                     mdecValueBaseUnit = unit.ToBaseUnitEnthalpie(value, _enthalpie)
                 End If
 
@@ -197,9 +206,9 @@ Public Class MassVolumeEnergy
         ' source's density or enthalpie.
         Me.New(copie(DirectCast(copie.mobjCurrentUnit, MassVolumeEnergy.Unit)), copie.Density, DirectCast(copie.mobjCurrentUnit, MassVolumeEnergy.Unit), copie.Enthalpie)
 
-        ' This replaces the Density built by the constructor with the source's own object, so
-        ' the new instance and the source share one Density.
-        _density = copie.Density
+        ' This replaces the Density built by the constructor with a new copy of the source's,
+        ' so the new instance and the source do not share one Density.
+        _density = New Density(copie.Density)
         _enthalpie = copie.Enthalpie
 
     End Sub
@@ -210,7 +219,7 @@ Public Class MassVolumeEnergy
     ''' <returns>Returns a Object independant copy of this instance</returns>
     ''' <remarks></remarks>
     Public Overrides Function Clone() As Object
-        ' The clone shares its Density object with this instance through the copy constructor.
+        ' The clone gets its own copy of the Density object through the copy constructor.
         ' Enthalpie is a Double and is copied by value.
         Return New MassVolumeEnergy(Me)
     End Function
