@@ -360,9 +360,9 @@ Public Class PressureDrop
 
             Public Overrides ReadOnly Property MeasurementSystem As enumMeasurementSystem
                 Get
-                    ' Anything filtering on MeasurementSystem will list mmHg among the imperial
+                    ' Anything filtering on MeasurementSystem will list mmHg among the metric
                     ' units.
-                    Return enumMeasurementSystem.Imperial
+                    Return enumMeasurementSystem.Metric
                 End Get
             End Property
 

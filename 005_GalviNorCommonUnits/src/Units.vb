@@ -584,7 +584,7 @@ Public Class Pressure
 
             Public Overrides ReadOnly Property MeasurementSystem() As enumMeasurementSystem
                 Get
-                    Return enumMeasurementSystem.Imperial
+                    Return enumMeasurementSystem.Metric
                 End Get
             End Property
 
