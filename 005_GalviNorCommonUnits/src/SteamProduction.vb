@@ -523,8 +523,14 @@ Public Class SteamProduction
         Set(value As Decimal)
             ' While deserializing, this holds the display-unit number until
             ' ConvertFromDeserialization runs. After deserialization has finished, the
-            ' assigned number is stored as is, as the base-unit value.
-            mdecValueBaseUnit = value
+            ' assigned number is taken to be in the current unit and stored in t/h.
+            If mboolDeserializing Or value = Decimal.MaxValue Or value = Decimal.MinValue Then
+                mdecValueBaseUnit = value
+            ElseIf mboolCompatibilityMode Or Not CType(mobjCurrentUnit, Unit).UsingEnthalpie Then
+                mdecValueBaseUnit = mobjCurrentUnit.ToBaseUnit(value)
+            Else
+                mdecValueBaseUnit = CType(mobjCurrentUnit, Unit).ToBaseUnitEnthalpie(value, mdecEnthalpie)
+            End If
             ConvertFromDeserialization()
         End Set
     End Property
