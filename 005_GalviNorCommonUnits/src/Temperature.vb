@@ -270,7 +270,7 @@ Public Class Temperature
             End Sub
             Public Overrides ReadOnly Property MeasurementSystem() As enumMeasurementSystem
                 Get
-                    Return enumMeasurementSystem.Metric
+                    Return enumMeasurementSystem.Imperial
                 End Get
             End Property
             ''' <summary>
