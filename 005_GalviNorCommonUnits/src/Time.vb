@@ -193,13 +193,13 @@ Public Class Time
             Public Overrides Function FromBaseUnit(ByVal value As Decimal) As Decimal
                 ' 1 year gives 31,536,000,000,000 µs, so years above about 2.5e15 no longer
                 ' fit in a Decimal.
-                Return value * YearToHour * HhToMmToSs * HhToMmToSs * 1000000.0
+                Return value * YearToHour * HhToMmToSs * HhToMmToSs * 1000000D
 
             End Function
 
             Public Overrides Function ToBaseUnit(ByVal value As Decimal) As Decimal
                 ' 1 µs comes out as about 3.17e-14 year.
-                Return value / YearToHour / HhToMmToSs / HhToMmToSs / 1000000.0
+                Return value / YearToHour / HhToMmToSs / HhToMmToSs / 1000000D
 
             End Function
         End Class
