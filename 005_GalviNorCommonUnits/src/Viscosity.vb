@@ -91,9 +91,9 @@ Public Class Viscosity
         ''' </summary>
         Private Const CentipoiseToPascalSecond As Decimal = 0.001D
         ''' <summary>
-        ''' 1 lbm/(ft·s) = 1.48816391 Pa·s, so 2 lbm/(ft·s) becomes 2.97632782 Pa·s.
+        ''' 1 lbm/(ft·s) = 1.488163943569553805 Pa·s, so 2 lbm/(ft·s) becomes 2.97632788713910761 Pa·s.
         ''' </summary>
-        Private Const PoundPerFeetSecondToPascalSecond As Decimal = 1.48816391D
+        Private Const PoundPerFeetSecondToPascalSecond As Decimal = 1.488163943569553805D
         Private Sub New(Symbol As String, Denotation As String)
             MyBase.New(Symbol, Denotation)
         End Sub
@@ -146,7 +146,7 @@ Public Class Viscosity
 
             Public Overrides ReadOnly Property MeasurementSystem() As enumMeasurementSystem
                 Get
-                    Return enumMeasurementSystem.Imperial
+                    Return enumMeasurementSystem.Metric
                 End Get
             End Property
 
