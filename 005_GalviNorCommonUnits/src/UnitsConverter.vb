@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Converts a number between two units of one family, for callers that hold units as IUnit.
-''' The density families go through their own Convert (liquid flows with their placeholder
-''' density, liquid costs with water at 4 °C); energy costs through EnergyCost.Convert.
+''' The density families go through their own Convert (liquid flows and liquid costs with water
+''' at 4 °C); energy costs through EnergyCost.Convert.
 ''' </summary>
 Public NotInheritable Class UnitsConverter
 

@@ -133,11 +133,11 @@ Public Class VolumeFlowLiquid
 		If Double.IsNaN(value) Then Return Double.NaN
 		If from.Equals([to]) Then Return value
 
-		' The density of 1 kg/m3 is a placeholder. Every barrel unit multiplies by the density
+		' The default liquid density, water at 4 °C, is used. Every barrel unit multiplies by the density
 		' on the way into the base unit and divides by it on the way out, so for
 		' barrel-to-barrel conversions its value cancels. The DirectCast throws if either unit
 		' is not an AbstractVolumeFlow.Unit.
-		Return CDbl(Convert(CDec(value), New Density(1, Density.Unit.KiloPerCubicMeter), DirectCast(from, AbstractVolumeFlow.Unit), DirectCast([to], AbstractVolumeFlow.Unit)))
+		Return CDbl(Convert(CDec(value), DirectCast(from, AbstractVolumeFlow.Unit), DirectCast([to], AbstractVolumeFlow.Unit)))
 	End Function
 
 	Public Overrides Function Clone() As Object
