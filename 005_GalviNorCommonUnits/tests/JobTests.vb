@@ -169,7 +169,8 @@ Public Class JobTests
     Public Sub SurvivesAnXmlRoundTrip()
         Dim serializer As New XmlSerializer(GetType(AMeasure))
         For Each original As AMeasure In {New Temperature(212D, Temperature.Unit.Fahrenheit),
-                                           New SteamProduction(1D, 2800D, SteamProduction.Unit.MegaWatt)}
+                                           New SteamProduction(1D, 2800D, SteamProduction.Unit.MegaWatt),
+                                           New MassCost(12.5D, MassCost.Unit.DollarPerMetricTon)}
             Dim text As New StringWriter()
             serializer.Serialize(text, original)
             Dim copy = CType(serializer.Deserialize(New StringReader(text.ToString())), AMeasure)

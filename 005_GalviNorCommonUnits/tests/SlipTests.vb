@@ -97,4 +97,37 @@ Public Class SlipTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub MeasuresSortByQuantityWhateverTheirUnits()
+        ' 500 mm is shorter than 1 m, as the < operator says.
+        Dim sorted As New List(Of AMeasure) From {New Length(1D, Length.Unit.Metre), New Length(500D, Length.Unit.Millimetre)}
+        sorted.Sort()
+        Assert.Equal(500D, sorted(0).Value)
+    End Sub
+
+    <Fact>
+    Public Sub ValueIsSetInTheCurrentUnit()
+        ' 0.05 $/kWh; 1 MW of steam at 2800 kJ/kg is 3600 / 2800 t/h; 2 l at 850 kg/m³ is 1.7 kg.
+        Dim cost As New EnergyCost(1D, EnergyCost.EnergyUnit.DollarPerKiloWattHour)
+        cost.Value = 0.05D
+        Near(0.05D, cost.Value, 0.000001D)
+        Dim steam As New SteamProduction(0D, 2800D, SteamProduction.Unit.MegaWatt)
+        steam.Value = 1D
+        Near(1.2857D, steam(SteamProduction.Unit.MetricTonPerHour), 0.0001D)
+        Dim fuel As New MassVolumeEnergy(0D, New Density(850D), MassVolumeEnergy.Unit.Litre, 0)
+        fuel.Value = 2D
+        Near(1.7D, fuel(MassVolumeEnergy.Unit.Kilogram), 0.000001D)
+    End Sub
+
+    <Fact>
+    Public Sub AnnualFlowOfAMissingHourlyFlowIsMissing()
+        Assert.True(Double.IsNaN(AnnualMassFlow.Convert(Double.NaN, MassFlow.Unit.KiloPerHour, AnnualMassFlow.Unit.KiloTonnePerYear, 8000.0)))
+    End Sub
+
+    <Fact>
+    Public Sub LiquidFlowWithoutDensityConvertsAsWater()
+        ' 1 kg/min of water is about 1 l/min.
+        Near(1D, CDec(UnitsConverter.Convert(1.0, AbstractVolumeFlow.Unit.KiloPerMinute, AbstractVolumeFlow.Unit.LitrePerMinute)), 0.001D)
+    End Sub
+
 End Class
