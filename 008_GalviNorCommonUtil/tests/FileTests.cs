@@ -38,6 +38,23 @@ namespace GalviNor.Common.Util.Tests
         }
 
         [Fact]
+        public void CsvFileReader_ReadsABareFileNameInTheCurrentDirectory()
+        {
+            File.WriteAllText(Path.Combine(_Folder, "data.csv"), "a,b\n");
+            string previous = Directory.GetCurrentDirectory();
+            Directory.SetCurrentDirectory(_Folder);
+            try
+            {
+                using (var reader = new CsvFileReader("data.csv"))
+                    Assert.True(reader.ReadRow(new CsvRow()));
+            }
+            finally
+            {
+                Directory.SetCurrentDirectory(previous);
+            }
+        }
+
+        [Fact]
         public void EmptyDirectory_KeepsTheListedFiles_AndDeletesSubfolders()
         {
             string kept = Path.Combine(_Folder, "kept.txt");
@@ -45,11 +62,15 @@ namespace GalviNor.Common.Util.Tests
             File.WriteAllText(Path.Combine(_Folder, "gone.txt"), "");
             Directory.CreateDirectory(Path.Combine(_Folder, "sub"));
             File.WriteAllText(Path.Combine(_Folder, "sub", "inner.txt"), "");
+            string keptInSubfolder = Path.Combine(_Folder, "held", "kept.txt");
+            Directory.CreateDirectory(Path.GetDirectoryName(keptInSubfolder));
+            File.WriteAllText(keptInSubfolder, "");
 
-            IO.EmptyDirectory(_Folder, keepFiles: new[] { kept });
+            IO.EmptyDirectory(_Folder, keepFiles: new[] { kept, keptInSubfolder });
 
             Assert.Equal(new[] { kept }, Directory.GetFiles(_Folder));
-            Assert.Empty(Directory.GetDirectories(_Folder));
+            Assert.Equal(new[] { Path.GetDirectoryName(keptInSubfolder) }, Directory.GetDirectories(_Folder));
+            Assert.True(File.Exists(keptInSubfolder));
 
             File.Delete(kept);
             IO.EmptyDirectory(_Folder, deleteDirectory: true);

@@ -27,5 +27,12 @@ namespace GalviNor.Common.Util.Tests
             Assert.True(Util.AlmostEquals(0.1 + 0.2, 0.3));
             Assert.False(Util.AlmostEquals(1e-9, 0));
         }
+
+        [Fact]
+        public void RoundDownAndRoundUp_KeepAValueThatHasTheGivenDecimals()
+        {
+            Assert.Equal(1.15, Util.RoundDown(1.15, 2));
+            Assert.Equal(1.1, Util.RoundUp(1.1, 2));
+        }
     }
 }
