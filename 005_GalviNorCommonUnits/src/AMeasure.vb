@@ -94,10 +94,10 @@ Public MustInherit Class AMeasure
             Return Me(mobjCurrentUnit)
         End Get
         Set(ByVal value As Decimal)
-            If value = UnitUtil.NaN OrElse value = UnitUtil.THRESHOLD OrElse mobjCurrentUnit Is Nothing Then
+            If mobjCurrentUnit Is Nothing Then
                 mdecValueBaseUnit = value
             Else
-                mdecValueBaseUnit = mobjCurrentUnit.ToBaseUnit(value)
+                UpdateProperties(value, CType(mobjCurrentUnit, AMeasure.Unit))
             End If
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Value"))
         End Set

@@ -895,10 +895,11 @@ Public Class EnergyCost
                 Else
                     ' A zero density is never used as a divisor. The per-kilogram base value
                     ' is returned instead.
-                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 OrElse UnitUtil.IsValidNumber(EnergyCost.FromMassCostToBaseUnit(MC, HHV)) = False Then
-                        Return EnergyCost.FromMassCostToBaseUnit(MC, HHV)
+                    Dim decBase As Decimal = EnergyCost.FromMassCostToBaseUnit(MC, HHV)
+                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 OrElse UnitUtil.IsValidNumber(decBase) = False Then
+                        Return decBase
                     End If
-                    Return EnergyCost.FromMassCostToBaseUnit(MC, HHV) / Density(Units.Density.Unit.KiloPerCubicMeter)
+                    Return decBase / Density(Units.Density.Unit.KiloPerCubicMeter)
                 End If
             End Function
         End Class
@@ -1029,12 +1030,13 @@ Public Class EnergyCost
                 If Density Is Nothing Then
                     Return EnergyCost.FromMassCostToBaseUnit(MC, hhv)
                 Else
-                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 OrElse UnitUtil.IsValidNumber(EnergyCost.FromMassCostToBaseUnit(MC, hhv)) = False Then
-                        Return EnergyCost.FromMassCostToBaseUnit(MC, hhv)
+                    Dim decBase As Decimal = EnergyCost.FromMassCostToBaseUnit(MC, hhv)
+                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 OrElse UnitUtil.IsValidNumber(decBase) = False Then
+                        Return decBase
                     End If
                     ' Per-kilogram ÷ density gives per-m³ terms, and × 35.3147 turns per-ft³
                     ' into per-m³ first. Both orders of the operations give the same product.
-                    Return EnergyCost.FromMassCostToBaseUnit(MC, hhv) / Density(Units.Density.Unit.KiloPerCubicMeter) * CUBICMETRE_TO_CUBICFEET
+                    Return decBase / Density(Units.Density.Unit.KiloPerCubicMeter) * CUBICMETRE_TO_CUBICFEET
                 End If
             End Function
         End Class
@@ -1075,10 +1077,11 @@ Public Class EnergyCost
                 Else
                     ' As for $/m³, a zero density returns the per-kilogram base value instead
                     ' of dividing.
-                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 OrElse UnitUtil.IsValidNumber(EnergyCost.FromMassCostToBaseUnit(MC, hhv)) = False Then
-                        Return EnergyCost.FromMassCostToBaseUnit(MC, hhv)
+                    Dim decBase As Decimal = EnergyCost.FromMassCostToBaseUnit(MC, hhv)
+                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 OrElse UnitUtil.IsValidNumber(decBase) = False Then
+                        Return decBase
                     End If
-                    Return EnergyCost.FromMassCostToBaseUnit(MC, hhv) / Density(Units.Density.Unit.KiloPerCubicMeter) * CUBICMETRE_TO_USGALLON
+                    Return decBase / Density(Units.Density.Unit.KiloPerCubicMeter) * CUBICMETRE_TO_USGALLON
                 End If
             End Function
         End Class
@@ -1116,10 +1119,11 @@ Public Class EnergyCost
                 If Density Is Nothing Then
                     Return EnergyCost.FromMassCostToBaseUnit(MC, hhv)
                 Else
-                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 OrElse UnitUtil.IsValidNumber(EnergyCost.FromMassCostToBaseUnit(MC, hhv)) = False Then
-                        Return EnergyCost.FromMassCostToBaseUnit(MC, hhv)
+                    Dim decBase As Decimal = EnergyCost.FromMassCostToBaseUnit(MC, hhv)
+                    If Density(Units.Density.Unit.KiloPerCubicMeter) = 0 OrElse UnitUtil.IsValidNumber(decBase) = False Then
+                        Return decBase
                     End If
-                    Return EnergyCost.FromMassCostToBaseUnit(MC, hhv) / Density(Units.Density.Unit.KiloPerCubicMeter) * CUBICMETRE_TO_IMPGALLON
+                    Return decBase / Density(Units.Density.Unit.KiloPerCubicMeter) * CUBICMETRE_TO_IMPGALLON
                 End If
             End Function
         End Class

@@ -524,7 +524,7 @@ Public Class SteamProduction
             ' While deserializing, this holds the display-unit number until
             ' ConvertFromDeserialization runs. After deserialization has finished, the
             ' assigned number is taken to be in the current unit and stored in t/h.
-            If mboolDeserializing Or value = Decimal.MaxValue Or value = Decimal.MinValue Then
+            If mboolDeserializing Or Not UnitUtil.IsValidNumber(value) Then
                 mdecValueBaseUnit = value
             ElseIf mboolCompatibilityMode Or Not CType(mobjCurrentUnit, Unit).UsingEnthalpie Then
                 mdecValueBaseUnit = mobjCurrentUnit.ToBaseUnit(value)
