@@ -134,8 +134,8 @@ public class DataGridExtended : DataGrid
             // This works only because sortedOnRows is ordered by row.
             for (var j = listCells.Count; j< sortedOnRows.Count; j++)
             {
-                //index de la row correspondant a la première cellule non encore placée
-                if (FindSelectedRowIndex(dataGrid, sortedOnRows[j]) == FindSelectedRowIndex(dataGrid, sortedOnRows[listCells.Count]))
+                //même row que la première cellule non encore placée
+                if (sortedOnRows[j].Item == sortedOnRows[listCells.Count].Item)
                 {
                     cellsOnRow.Add(sortedOnRows[j]);
                 }
