@@ -184,14 +184,14 @@ namespace GalviNor.Common.Presentation
             // stored list is trimmed here only once.
             _IsSwitchingFromSerieToFixed = true;
 
-            // Trimming from the end keeps the first value; an empty Serie would never reach a
-            // count of one.
-            while (Serie.Count != 1)
+            // Trimming from the end keeps the first value; an empty list is left empty here
+            // (IsFixed below gives the stored list its 0).
+            while (Serie.Count > 1)
             {
                 Serie.RemoveAt(Serie.Count - 1);
             }
 
-            while (_ConcreteSerieDouble.Serie.Count != 1)
+            while (_ConcreteSerieDouble.Serie.Count > 1)
             {
                 _ConcreteSerieDouble.Serie.RemoveAt(_ConcreteSerieDouble.Serie.Count - 1);
             }

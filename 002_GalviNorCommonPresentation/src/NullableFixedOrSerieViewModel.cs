@@ -276,9 +276,9 @@ namespace GalviNor.Common.Presentation
 
                         if (IsSerie)
                         {
-                            // In list mode, the flag makes the next single removal leave the
-                            // stored list and its item hook untouched.
-                            _IgnoreNextRemove = true;
+                            // In list mode every row is mirrored, so the next single removal
+                            // takes its value from the stored list and unhooks its row.
+                            _IgnoreNextRemove = false;
                         }
                         else
                         {

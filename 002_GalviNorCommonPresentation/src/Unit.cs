@@ -55,11 +55,10 @@ namespace GalviNor.Common.Presentation
                 {
                     Unit<T>.Instances.Add(key, new Unit< T>(type, concreteUnit));
                 }
-            }
 
-            // The read is made outside the lock; the key is present because it was added above if
-            // missing.
-            return Unit<T>.Instances[key];
+                // The read is made under the lock too, so that it never meets another thread's add.
+                return Unit<T>.Instances[key];
+            }
         }
 
         public override string ToString()
