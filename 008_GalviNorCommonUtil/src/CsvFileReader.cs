@@ -58,7 +58,7 @@ namespace GalviNor.Common.Util
 
             int nbCharacterProccessed = 0;
             int nbCurrentItem = 0;
-            while (nbCharacterProccessed < row.LineText.Length)
+            while (nbCharacterProccessed <= row.LineText.Length)
             {
                 string currentItem = string.Empty;
                 int startIndex = nbCharacterProccessed;
@@ -91,12 +91,9 @@ namespace GalviNor.Common.Util
                     nbCharacterProccessed++;
                 }
 
-                // A trailing comma is consumed without producing an empty last field, so "a,b,"
-                // gives two items, not three.
-                if (nbCharacterProccessed < row.LineText.Length)
-                {
-                    nbCharacterProccessed++;
-                }
+                // Steps over the comma, or past the end of the line to end the loop; after a trailing
+                // comma one more pass adds an empty last field, so "a,b," gives three items.
+                nbCharacterProccessed++;
             }
 
             // Drops the leftover items from a longer previous row so Count matches this line.

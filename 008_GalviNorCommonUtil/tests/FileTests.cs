@@ -23,7 +23,7 @@ namespace GalviNor.Common.Util.Tests
         public void CsvFileReader_ReadsEachLineIntoTheReusedRow()
         {
             string path = Path.Combine(_Folder, "data.csv");
-            File.WriteAllText(path, "a,b,c\n1,2\n");
+            File.WriteAllText(path, "a,b,c\n1,2\nx,\n");
             var row = new CsvRow();
 
             using (var reader = new CsvFileReader(path))
@@ -33,6 +33,8 @@ namespace GalviNor.Common.Util.Tests
                 Assert.True(reader.ReadRow(row));
                 Assert.Equal(new[] { "1", "2" }, row);
                 Assert.Equal("1,2", row.LineText);
+                Assert.True(reader.ReadRow(row));
+                Assert.Equal(new[] { "x", "" }, row);
                 Assert.False(reader.ReadRow(row));
             }
         }
