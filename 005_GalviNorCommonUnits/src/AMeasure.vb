@@ -146,7 +146,8 @@ Public MustInherit Class AMeasure
             For Each Unit As AUnit In CType(mobjCurrentUnit, AUnit).AllUnits
                 If Unit.Denotation.ToLower.Equals(value.ToLower) Then
                     mobjCurrentUnit = Unit
-                    Me.mdecValueBaseUnit = mobjCurrentUnit.ToBaseUnit(Me.mdecValueBaseUnit)
+                    ' The markers stay as they are.
+                    If UnitUtil.IsValidNumber(Me.mdecValueBaseUnit) Then Me.mdecValueBaseUnit = mobjCurrentUnit.ToBaseUnit(Me.mdecValueBaseUnit)
                     Exit For
                 End If
             Next
@@ -206,10 +207,10 @@ Public MustInherit Class AMeasure
     End Sub
 
     Public Sub New(ByVal Base As AMeasure, ByVal Proposed As AMeasure)
-        ' Both arguments must be non-null. The result takes Base's current unit. A THRESHOLD
-        ' Proposed against a NaN Base overflows Decimal in the subtraction and throws
-        ' OverflowException.
-        Me.New(Proposed.mdecValueBaseUnit - Base.mdecValueBaseUnit, CType(Base.mobjCurrentUnit, AMeasure.Unit))
+        ' Both arguments must be non-null. The result takes Base's current unit, and the
+        ' difference of the base values is read in it. A THRESHOLD Proposed against a NaN Base
+        ' overflows Decimal in the subtraction and throws OverflowException.
+        Me.New(Base.mobjCurrentUnit.FromBaseUnit(Proposed.mdecValueBaseUnit - Base.mdecValueBaseUnit), CType(Base.mobjCurrentUnit, AMeasure.Unit))
     End Sub
 
 #End Region

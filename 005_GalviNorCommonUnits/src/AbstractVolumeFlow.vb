@@ -2589,7 +2589,9 @@ Public MustInherit Class AbstractVolumeFlow : Inherits AMeasure
             End Function
 
             Public Overloads Overrides Function ToBaseUnitDensity(ByVal Value As Decimal, ByVal Density As Density) As Decimal
-                If Not UnitUtil.IsValidNumber(Density) Then
+                If Not UnitUtil.IsValidNumber(Value) Then
+                    Return Decimal.MaxValue
+                ElseIf Not UnitUtil.IsValidNumber(Density) Then
                     Return Decimal.MaxValue
                 Else
                     Return Me.ToBaseUnit(Value) * Density.Value(Density.Unit.KiloPerCubicMeter)
@@ -2646,7 +2648,9 @@ Public MustInherit Class AbstractVolumeFlow : Inherits AMeasure
             End Function
 
             Public Overloads Overrides Function ToBaseUnitDensity(ByVal Value As Decimal, ByVal Density As Density) As Decimal
-                If Not UnitUtil.IsValidNumber(Density) Then
+                If Not UnitUtil.IsValidNumber(Value) Then
+                    Return Decimal.MaxValue
+                ElseIf Not UnitUtil.IsValidNumber(Density) Then
                     Return Decimal.MaxValue
                 Else
                     Return Me.ToBaseUnit(Value) * Density.Value(Density.Unit.KiloPerCubicMeter)

@@ -91,7 +91,7 @@ Public Class Co2Ratio
                 If Unit Is Nothing Then
                     Return 0
                 ElseIf Not UnitUtil.IsValidDenominator(mobjHHV.Value(LatentHeat.Unit.KiloJouleKilo)) Then
-                    If Unit.IsMass Then
+                    If Not Unit.IsMass Then
                         Return UnitConst.NULL
                     Else
                         Return Unit.FromBaseUnit(mdecBaseValue, LatentHeat.OneGigaJoulePerKilo)
@@ -137,7 +137,7 @@ Public Class Co2Ratio
     Public Sub New(ByVal Value As Decimal, ByVal HHV As LatentHeat, ByVal Unit As Co2RatioUnit)
         If Unit Is Nothing Then
             Throw New ArgumentNullException("Unit", "New Co2Ratio invalid Unit parameter")
-        ElseIf HHV Is Nothing And Unit.IsMass Then
+        ElseIf HHV Is Nothing And Not Unit.IsMass Then
             Throw New ArgumentNullException("HHV", "New Co2Ratio invalid HHV parameter")
         Else
             If Not HHV Is Nothing Then mobjHHV = New LatentHeat(HHV)
@@ -274,10 +274,10 @@ Public Class Co2Ratio
         Protected mstrDenotation As String
         Protected mintDecimalPrecisionBonus As Integer = 0 'Supplément de précision, par rapport au système par défaut
         ''' <summary>
-        ''' Set for kg CO2/kg and lb CO2/lb. Value(Unit) returns NULL for these when the HHV is not
-        ''' a valid denominator.
+        ''' Set for kg CO2/kg and lb CO2/lb, the units that need no HHV. Value(Unit) returns NULL
+        ''' for the other units when the HHV is not a valid denominator.
         ''' </summary>
-        Protected mboolIsMass As Boolean = False  ' Est-ce que cette unité a besoin du HHV pour les conversions 
+        Protected mboolIsMass As Boolean = False  ' Est-ce que cette unité se passe du HHV pour les conversions 
 
 #End Region
 

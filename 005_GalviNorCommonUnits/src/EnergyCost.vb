@@ -1247,10 +1247,10 @@ Public Class EnergyCost
         Set(ByVal Value As String)
             For Each Unit As EnergyUnit In EnergyUnit.AllUnitsFunction()
                 ' Matching on Denotation ignores case. A name with no match leaves the cost
-                ' unchanged.
+                ' unchanged, and a sentinel is kept as it is.
                 If Unit.Denotation.ToLower.Equals(Value.ToLower) Then
                     Me.mobjCurrentUnit = Unit
-                    Me.mdecBaseUnitValue = Me.mobjCurrentUnit.ToBaseUnit(Me.mdecBaseUnitValue, Me.mobjHHV, Me.mobjDensity)
+                    If UnitUtil.IsValidNumber(Me.mdecBaseUnitValue) Then Me.mdecBaseUnitValue = Me.mobjCurrentUnit.ToBaseUnit(Me.mdecBaseUnitValue, Me.mobjHHV, Me.mobjDensity)
                     Return
                 End If
             Next

@@ -106,7 +106,7 @@ Public Class HeatLoad
             End If
         Next
 
-        mdecValueBaseUnit = decCumul
+        mdecValueBaseUnit = Unit.ToBaseUnit(decCumul)
     End Sub
 
     ''' <summary>

@@ -23,7 +23,8 @@ Public Class MassFlow
             Return Me.Value(mobjCurrentUnit)
         End Get
         Set(value As Decimal)
-            mdecValueBaseUnit = value
+            ' The number is taken in the current unit and stored in kg/yr.
+            UpdateProperties(value, CType(mobjCurrentUnit, AMeasure.Unit))
         End Set
     End Property
 
@@ -48,13 +49,11 @@ Public Class MassFlow
             Return mobjCurrentUnit.Denotation
         End Get
         Set(value As String)
-            ' The test is a case-insensitive substring match, and the first unit in AllUnits
-            ' order whose denotation appears in the text wins. The order of AllUnits therefore
-            ' decides the result when one denotation is contained in another. If nothing
+            ' The test is a case-insensitive match on the whole denotation. If nothing
             ' matches, neither the unit nor the value changes.
             For Each objUnit As AUnit In Unit.BaseUnit.AllUnits
                 ' A Nothing value throws NullReferenceException at ToLower.
-                If value.ToLower().Contains(objUnit.Denotation.ToLower()) Then
+                If value.ToLower().Equals(objUnit.Denotation.ToLower()) Then
                     mobjCurrentUnit = objUnit
                     ' When the stored number is not valid, such as the Decimal.MaxValue
                     ' sentinel, only the unit changes and the sentinel is kept as it is.
@@ -82,8 +81,9 @@ Public Class MassFlow
     End Sub
 
     Public Sub New()
-        ' Starts at zero in kg/s.
-        Me.New(Decimal.Zero, Unit.KiloPerSecond)
+        ' Starts at zero in kg/yr, the unit the number is stored in, so that XmlSerializer's
+        ' Value and then CurrentUnitDenotation read a saved flow back in its own unit.
+        Me.New(Decimal.Zero, Unit.BaseUnit)
     End Sub
 
 

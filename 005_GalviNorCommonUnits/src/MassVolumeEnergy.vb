@@ -31,18 +31,21 @@ Public Class MassVolumeEnergy
             Return _density
         End Get
         Set(ByVal value As Density)
+            ' The quantity read in the current unit before the change. The base/proposed
+            ' constructor assigns the first density, and there is no reading to keep then.
+            Dim current As Decimal = If(_density Is Nothing, Decimal.MaxValue, Me.Value)
 
             ' The field holds a new Density built from the argument, never the caller's
             ' instance.
             _density = New Density(value)
 
-            ' Each assignment of a positive density passes the stored base number to the
-            ' current unit's ToBaseUnitDensity as if it were a quantity in that unit, and
-            ' keeps the result as the new base value. For litres at 850 kg/m³, a stored 2000
-            ' becomes 2000 / 1000 × 850 = 1700. Assigning the same density again converts 1700
-            ' in turn. A density of zero or less leaves the base value untouched.
-            If Not _density Is Nothing AndAlso _density.Value > 0 _
-                Then Me.mdecValueBaseUnit = DirectCast(mobjCurrentUnit, MassVolumeEnergy.Unit).ToBaseUnitDensity(mdecValueBaseUnit, _density)
+            ' Each assignment of a positive density keeps the quantity read in the current
+            ' unit and converts it to the base value with the new density. For 2 litres, the
+            ' base becomes 2 / 1000 × 850 = 1.7 kg at 850 kg/m³, and assigning the same
+            ' density again changes nothing. A density of zero or less, or no usable reading,
+            ' leaves the base value untouched.
+            If Not _density Is Nothing AndAlso _density.Value > 0 AndAlso UnitUtil.IsValidNumber(current) _
+                Then Me.mdecValueBaseUnit = DirectCast(mobjCurrentUnit, MassVolumeEnergy.Unit).ToBaseUnitDensity(current, _density)
 
         End Set
     End Property
@@ -182,9 +185,9 @@ Public Class MassVolumeEnergy
 
     Public Sub New(ByVal base As MassVolumeEnergy, ByVal proposed As MassVolumeEnergy, ByVal enthalpie As Double)
         MyBase.New(base, proposed)
-        ' This goes through the Density setter, so a positive combined density also reconverts
-        ' the base value left by MyBase.New. The overload below assigns the field directly and
-        ' skips that step.
+        ' This goes through the Density setter. It is the first density, so the base value left
+        ' by MyBase.New stays as it is, as in the overload below, which assigns the field
+        ' directly.
         Me.Density = New Density(base.Density, proposed.Density)
         _enthalpie = enthalpie
     End Sub

@@ -170,7 +170,10 @@ Public Class JobTests
         Dim serializer As New XmlSerializer(GetType(AMeasure))
         For Each original As AMeasure In {New Temperature(212D, Temperature.Unit.Fahrenheit),
                                            New SteamProduction(1D, 2800D, SteamProduction.Unit.MegaWatt),
-                                           New MassCost(12.5D, MassCost.Unit.DollarPerMetricTon)}
+                                           New MassCost(12.5D, MassCost.Unit.DollarPerMetricTon),
+                                           New MassFlow(2.4D, MassFlow.Unit.OvenDryMetricTonPerDay),
+                                           New Density(Decimal.MaxValue, Density.Unit.GramsPerCubicCentimeter),
+                                           New VolumeFlowLiquid(Decimal.MaxValue, New Density(1000D), CType(AbstractVolumeFlow.Unit.CubicMetrePerDay, AbstractVolumeFlow.Unit))}
             Dim text As New StringWriter()
             serializer.Serialize(text, original)
             Dim copy = CType(serializer.Deserialize(New StringReader(text.ToString())), AMeasure)
@@ -178,6 +181,10 @@ Public Class JobTests
             Assert.Equal(original.CurrentUnitDenotation, copy.CurrentUnitDenotation)
             Assert.True(original.Equals(copy, 10, True), text.ToString())
         Next
+        Dim costText As New StringWriter()
+        Dim costSerializer As New XmlSerializer(GetType(EnergyCost))
+        costSerializer.Serialize(costText, New EnergyCost(Decimal.MaxValue, EnergyCost.EnergyUnit.DollarPerMegaJoule))
+        Assert.Equal(Decimal.MaxValue, CType(costSerializer.Deserialize(New StringReader(costText.ToString())), EnergyCost).Value)
     End Sub
 
 End Class

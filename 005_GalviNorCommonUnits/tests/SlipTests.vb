@@ -117,6 +117,26 @@ Public Class SlipTests
         Dim fuel As New MassVolumeEnergy(0D, New Density(850D), MassVolumeEnergy.Unit.Litre, 0)
         fuel.Value = 2D
         Near(1.7D, fuel(MassVolumeEnergy.Unit.Kilogram), 0.000001D)
+        fuel.Density = New Density(850D)
+        Near(1.7D, fuel(MassVolumeEnergy.Unit.Kilogram), 0.000001D)
+        Dim flow As New MassFlow(0D, MassFlow.Unit.MetricTonPerHour)
+        flow.Value = 7.2D
+        Near(2D, flow(MassFlow.Unit.KiloPerSecond), 0.000001D)
+    End Sub
+
+    <Fact>
+    Public Sub SumsAndDifferencesKeepTheirUnit()
+        ' 1 kW + 1 kW summed in Btu/h is 2 kW; 1.2 g/cm³ less 1 g/cm³ is 0.2 g/cm³.
+        Near(2D, (New HeatLoad(HeatLoad.Unit.BTUPerHours, New HeatLoad(1D, HeatLoad.Unit.KiloWatt), New HeatLoad(1D, HeatLoad.Unit.KiloWatt)))(HeatLoad.Unit.KiloWatt))
+        Near(0.2D, (New Density(New Density(1D, Density.Unit.GramsPerCubicCentimeter), New Density(1.2D, Density.Unit.GramsPerCubicCentimeter))).Value, 0.000001D)
+    End Sub
+
+    <Fact>
+    Public Sub Co2RatioNeedsAHeatingValueOnlyForEnergyUnits()
+        Assert.Equal(2.5D, (New Co2Ratio(2.5D, Nothing, Co2Ratio.Co2RatioUnit.KilogramPerKilogram)).Value(Co2Ratio.Co2RatioUnit.KilogramPerKilogram))
+        Assert.Throws(Of ArgumentNullException)(Function() New Co2Ratio(50D, Nothing, Co2Ratio.Co2RatioUnit.KiloPerGigaJoule))
+        Dim noHhv As New Co2Ratio(2.5D, New LatentHeat(0D), Co2Ratio.Co2RatioUnit.KilogramPerKilogram)
+        Assert.Equal(UnitConst.NULL, noHhv.Value(Co2Ratio.Co2RatioUnit.KiloPerGigaJoule))
     End Sub
 
     <Fact>
